@@ -491,6 +491,8 @@ namespace BelneZo
             this.txtPartNoSubmit.KeyPress +=
                 new System.Windows.Forms.KeyPressEventHandler(this.txtPartNoSubmit_KeyPress);
             this.txtPartNoSubmit.Leave += new System.EventHandler(this.txtPartNoSubmit_Leave);
+            this.txtPartNoSubmit.PreviewKeyDown +=
+                new System.Windows.Forms.PreviewKeyDownEventHandler(this.txtPartNoSubmit_PreviewKeyDown);
             // 
             // panel10
             // 

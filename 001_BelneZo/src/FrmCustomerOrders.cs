@@ -2738,7 +2738,7 @@ namespace BelneZo
                         {
                             var CheckBackOrder = new DataTable();
                             CheckBackOrder = WebService.CheckBackOrder(cmb_AccountNoSubmited.Text.ToString(),
-                                Convert.ToString(GrdSearchSubmit.CurrentRow.Cells["Description"].Value));
+                                Convert.ToString(GrdSearchSubmit.CurrentRow.Cells["Part_No"].Value));
                             var Count = new DataTable();
                             Count = WebService.TotalBackOrder(cmb_AccountNoSubmited.Text.ToString());
                             if (CheckBackOrder.Rows.Count > 0)

@@ -1,0 +1,24 @@
+using System;
+using System.Windows.Forms;
+
+namespace BelneZo
+{
+    static class Program
+    {
+        /// <summary>
+        /// Started as "BelneZo.exe EMAIL": the e-mail is the user whose accounts the form loads.
+        /// </summary>
+        [STAThread]
+        static void Main(string[] args)
+        {
+            Application.EnableVisualStyles();
+            Application.SetCompatibleTextRenderingDefault(false);
+            // Log's own folder lookup cuts paths at "\" only; handing it the program's folder makes
+            // entries land in Log beside the program on every system.
+            new Log.Log(Application.StartupPath, DateTime.Now.ToString("dd-MMM-yyyy") + ".log");
+            if (args.Length > 0)
+                Common.Username = args[0];
+            Application.Run(new FrmCustomerOrders());
+        }
+    }
+}
