@@ -7,4 +7,4 @@ export MONO_IOMAP=all
 dotnet build BelneZo.sln -nologo -v q
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 runner="$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
-xvfb-run -a mono "$runner" tests/LibraryTests/bin/Debug/net48/LibraryTests.dll
+xvfb-run -a mono "$runner" tests/LibraryTests/bin/Debug/net48/LibraryTests.dll tests/BelneZoTests/bin/Debug/net48/BelneZoTests.dll -noshadow

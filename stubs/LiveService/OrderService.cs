@@ -11,7 +11,8 @@ using BelneZo.LiveService;
 
 namespace LiveService
 {
-    [ServiceBehavior(InstanceContextMode = InstanceContextMode.Single, ConcurrencyMode = ConcurrencyMode.Single)]
+    [ServiceBehavior(InstanceContextMode = InstanceContextMode.Single, ConcurrencyMode = ConcurrencyMode.Single,
+        UseSynchronizationContext = false)]
     public class OrderService : Service1Soap
     {
         private readonly DataSet data = new DataSet("OrderData");

@@ -13,7 +13,7 @@ namespace LiveService
     {
         static void Main(string[] args)
         {
-            string seed = args.Length > 0 ? args[0] : AppDomain.CurrentDomain.BaseDirectory + "Seed.xml";
+            string seed = args.Length > 0 ? args[0] : System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Seed.xml");
             string url = ConfigurationManager.AppSettings["ServiceUrl"];
             using (var host = new ServiceHost(new OrderService(seed), new Uri(url)))
             {
