@@ -46,6 +46,11 @@ namespace BelneZoTests
 
         public FormDriver(string email)
         {
+            // Under Mono, a service call made on a thread with the forms' synchronization context
+            // now and then waits for a continuation posted to that same, blocked thread, until it
+            // times out. The forms use no asynchronous code, so the tests run them without one.
+            WindowsFormsSynchronizationContext.AutoInstall = false;
+            System.Threading.SynchronizationContext.SetSynchronizationContext(null);
             new Log.Log(LogFolder, "");
             timer.Tick += AnswerModals;
             timer.Start();
