@@ -636,7 +636,7 @@ namespace BelneZo
                         {
                             // Removing a row of the bound grid deletes the matching DataRow, so
                             // the Compute sums in SetTotal no longer include it.
-                            GrdMaterialDetail.Rows.RemoveAt(GrdMaterialDetail.CurrentRow.Index);
+                            ((DataTable) GrdMaterialDetail.DataSource).Rows.RemoveAt(GrdMaterialDetail.CurrentRow.Index);
                             SetTotal();
                         }
                     }
@@ -651,7 +651,7 @@ namespace BelneZo
                         MessageBoxButtons.YesNo);
                     if (result == DialogResult.Yes)
                     {
-                        GrdMaterialDetail.Rows.RemoveAt(GrdMaterialDetail.CurrentRow.Index);
+                        ((DataTable) GrdMaterialDetail.DataSource).Rows.RemoveAt(GrdMaterialDetail.CurrentRow.Index);
                         SetTotal();
                     }
                 }
@@ -1962,7 +1962,7 @@ namespace BelneZo
                         MessageBoxButtons.YesNo);
                     if (result == DialogResult.Yes)
                     {
-                        GrdMaterialDetail.Rows.RemoveAt(GrdMaterialDetail.CurrentRow.Index);
+                        ((DataTable) GrdMaterialDetail.DataSource).Rows.RemoveAt(GrdMaterialDetail.CurrentRow.Index);
                         SetTotal();
                     }
                 }
@@ -2530,7 +2530,7 @@ namespace BelneZo
                             Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value), SelectDelete);
                         if (isdeleted)
                         {
-                            DgvOrderSubmited.Rows.RemoveAt(DgvOrderSubmited.CurrentRow.Index);
+                            ((DataTable) DgvOrderSubmited.DataSource).Rows.RemoveAt(DgvOrderSubmited.CurrentRow.Index);
                         }
                         else
                         {
@@ -2539,7 +2539,7 @@ namespace BelneZo
                     }
                     else
                     {
-                        DgvOrderSubmited.Rows.RemoveAt(DgvOrderSubmited.CurrentRow.Index);
+                        ((DataTable) DgvOrderSubmited.DataSource).Rows.RemoveAt(DgvOrderSubmited.CurrentRow.Index);
                     }
                     // Deleting the last line also deletes the order header on the server, then
                     // reloads the history and the lines for whichever request is current

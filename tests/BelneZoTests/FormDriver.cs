@@ -54,10 +54,8 @@ namespace BelneZoTests
             new Log.Log(LogFolder, "");
             timer.Tick += AnswerModals;
             timer.Start();
-            var data = Data;
-            data.Clear();
-            data.ReadXml(Seed, XmlReadMode.IgnoreSchema);
-            data.AcceptChanges();
+            var data = Service.GetType().GetField("data", Members);
+            data.SetValue(Service, data.GetValue(new stub::LiveService.OrderService(Seed)));
             typeof(FrmCustomerOrders).Assembly.GetType("BelneZo.Common").GetField("Username").SetValue(null, email);
         }
 
@@ -128,7 +126,7 @@ namespace BelneZoTests
         /// <summary>Raises an event on a control as the user's input would, through its On... method.</summary>
         public void Raise(Control control, string onEvent, EventArgs args)
         {
-            typeof(Control).GetMethod(onEvent, Members).Invoke(control, new object[] { args });
+            control.GetType().GetMethod(onEvent, Members).Invoke(control, new object[] { args });
             Application.DoEvents();
         }
 
@@ -167,12 +165,64 @@ namespace BelneZoTests
         /// <summary>Types a value into a grid cell's editor and ends the edit, as the user would.</summary>
         public bool Edit(DataGridView grid, int row, string column, string text)
         {
-            grid.CurrentCell = grid[column, row];
-            grid.BeginEdit(true);
+            MoveTo(grid, row, column);
+            if (!grid.IsCurrentCellInEditMode && !grid.BeginEdit(true))
+                return false;
             grid.EditingControl.Text = text;
             var ended = grid.EndEdit();
+            if (!ended)
+                grid.CancelEdit();
             Application.DoEvents();
             return ended;
+        }
+
+        /// <summary>Makes a cell current, ending any edit first, as moving there does.</summary>
+        public void MoveTo(DataGridView grid, int row, string column)
+        {
+            if (grid.CurrentCell != grid[column, row])
+            {
+                grid.EndEdit();
+                grid.CurrentCell = grid[column, row];
+            }
+            // Mono's grid leaves the binding's position behind, and removes rows at that position.
+            if (grid.DataSource != null)
+                grid.BindingContext[grid.DataSource].Position = row;
+        }
+
+        /// <summary>Clicks a cell: it becomes current, then the grid's CellClick is raised.</summary>
+        public void Click(DataGridView grid, int row, string column)
+        {
+            MoveTo(grid, row, column);
+            Raise(grid, "OnCellClick", new DataGridViewCellEventArgs(grid.Columns[column].Index, row));
+        }
+
+        /// <summary>Opens the history tab for the account at that index and chooses its order with that request number.</summary>
+        public void OpenOrder(int account, int requestNo)
+        {
+            Get<TabControl>("tabControl1").SelectedIndex = 1;
+            SelectAccount(account, "cmb_AccountNoSubmited");
+            var orders = Grid("DgvOrderNoSubmit");
+            Click(orders, orders.Rows.Cast<DataGridViewRow>().Single(r => (int) r.Cells["REQUEST_NO"].Value == requestNo).Index, "REQUEST_DATE");
+        }
+
+        /// <summary>Stores a "Not Transmitted" order in the stand-in, as the first tab's Save does.</summary>
+        public static void SavedOrder(string account, int requestNo, params string[] partNos)
+        {
+            Service.SaveMainTabHeader(requestNo.ToString(), account, "Not Transmitted");
+            foreach (var part in partNos)
+            {
+                var product = Data.Tables["Products"].Select("Part_No = '" + part + "'")[0];
+                var net = (decimal) product["Price"];
+                var vat = Math.Round(net * (decimal) product["Vat"] / 100, 2);
+                Service.SaveMainTab(requestNo.ToString(), account, part, (string) product["Description"], "Y", "1",
+                    net.ToString(), net.ToString(), product["Vat"].ToString(), vat.ToString(), (net + vat).ToString(),
+                    "0", "0", "0", "Not Transmitted", product["StockLimit"].ToString());
+            }
+        }
+
+        public static DataRow[] Lines(string account, int requestNo)
+        {
+            return Service.DgvOrderNoSubmitCellDoubleClick(account, requestNo.ToString(), "").Rows.Cast<DataRow>().ToArray();
         }
 
         public string[] Footer(params string[] boxes)
