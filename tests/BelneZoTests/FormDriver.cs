@@ -31,6 +31,7 @@ namespace BelneZoTests
         private static readonly ServiceHost Host = OpenHost();
         private readonly Queue<Action<Form>> answers = new Queue<Action<Form>>();
         private readonly HashSet<Form> seen = new HashSet<Form>();
+        private Exception error;
         private readonly Timer timer = new Timer { Interval = 20 };
         public readonly List<string> Messages = new List<string>();
         public readonly string LogFolder = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "belnezotest_" + Guid.NewGuid().ToString("N"));
@@ -95,7 +96,11 @@ namespace BelneZoTests
                     Messages.Add((string) form.GetType().GetField("msgbox_text", Members).GetValue(form));
                 var answer = answers.Count > 0 ? answers.Dequeue() : f => f.DialogResult = DialogResult.No;
                 // Run from the window's own loop, so that the windows it opens in turn are answered too.
-                form.BeginInvoke(answer, form);
+                form.BeginInvoke((Action) (() =>
+                {
+                    try { answer(form); }
+                    catch (Exception ex) { error = ex; form.DialogResult = DialogResult.Cancel; }
+                }));
             }
         }
 
@@ -225,6 +230,12 @@ namespace BelneZoTests
             return Service.DgvOrderNoSubmitCellDoubleClick(account, requestNo.ToString(), "").Rows.Cast<DataRow>().ToArray();
         }
 
+        public string Logged()
+        {
+            var file = System.IO.Path.Combine(LogFolder, "Log", DateTime.Now.ToString("dd-MMM-yyyy") + ".log");
+            return System.IO.File.Exists(file) ? System.IO.File.ReadAllText(file) : "";
+        }
+
         public string[] Footer(params string[] boxes)
         {
             return boxes.Select(b => Get<TextBox>(b).Text).ToArray();
@@ -235,6 +246,8 @@ namespace BelneZoTests
             if (Form != null)
                 Form.Dispose();
             timer.Dispose();
+            if (error != null)
+                throw new Exception("A modal window's answer failed", error);
         }
     }
 }
