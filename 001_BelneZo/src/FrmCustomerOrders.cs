@@ -2875,7 +2875,7 @@ namespace BelneZo
                     DgvOrderSubmited.Columns["TOTAL_AMOUNT"].HeaderText = "Total Amount";
                     DgvOrderSubmited.Columns["TOTAL_AMOUNT"].DefaultCellStyle.Format = "0.00##";
                     DgvOrderSubmited.Columns["TOTAL_AMOUNT"].DisplayIndex = 10;
-                    DgvOrderSubmited.Columns["DELETE"].DisplayIndex = DgvOrderSubmited.Columns.Count - 1;
+                    DgvOrderSubmited.Columns["Delete"].DisplayIndex = DgvOrderSubmited.Columns.Count - 1;
                     DgvOrderSubmited.Refresh();
                     // For an invoiced order, partly delivered lines are revalued at the invoiced
                     // quantity, and cancelled lines are set to zero. Price 5 with 6 of 10 invoiced
@@ -2914,7 +2914,7 @@ namespace BelneZo
                         DgvOrderSubmited.Columns["ORDER_DATE"].Visible = false;
                         DgvOrderSubmited.Columns["ORDER_NO"].Visible = false;
                         DgvOrderSubmited.Columns["InvoicedQty"].Visible = false;
-                        DgvOrderSubmited.Columns["Available"].Visible = true;
+                        DgvOrderSubmited.Columns["AVAILABLE"].Visible = true;
                         btnTransmit_Submit.Visible = true;
                         btnSave_Submit.Visible = true;
                     }
@@ -2923,7 +2923,7 @@ namespace BelneZo
                         DgvOrderSubmited.Columns["ORDER_DATE"].Visible = true;
                         DgvOrderSubmited.Columns["ORDER_NO"].Visible = true;
                         DgvOrderSubmited.Columns["InvoicedQty"].Visible = true;
-                        DgvOrderSubmited.Columns["Available"].Visible = false;
+                        DgvOrderSubmited.Columns["AVAILABLE"].Visible = false;
                         btnTransmit_Submit.Visible = false;
                         btnSave_Submit.Visible = false;
                     }

@@ -23,12 +23,9 @@ namespace BelneZoTests
         private const BindingFlags Members = BindingFlags.Instance | BindingFlags.Static | BindingFlags.Public | BindingFlags.NonPublic;
         private static readonly string ServiceUrl = ConfigurationManager.AppSettings["ConnectionCheckUrl"];
         private static readonly string Seed = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Seed.xml");
-        /// <summary>
-        /// One stand-in serves the whole run (a host opened again on the same port under Mono may
-        /// leave calls hanging); each test puts its data back to the seed.
-        /// </summary>
+        /// <summary>One stand-in serves the run; each test puts its data back to the seed.</summary>
         public static readonly stub::LiveService.OrderService Service = new stub::LiveService.OrderService(Seed);
-        private static readonly ServiceHost Host = OpenHost();
+        private static ServiceHost host;
         private readonly Queue<Action<Form>> answers = new Queue<Action<Form>>();
         private readonly HashSet<Form> seen = new HashSet<Form>();
         private Exception error;
@@ -37,12 +34,11 @@ namespace BelneZoTests
         public readonly string LogFolder = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "belnezotest_" + Guid.NewGuid().ToString("N"));
         public FrmCustomerOrders Form;
 
-        private static ServiceHost OpenHost()
+        /// <summary>Stops the stand-in, as if the service could not be reached; the next test starts it again.</summary>
+        public static void StopService()
         {
-            var host = new ServiceHost(Service, new Uri(ServiceUrl));
-            host.AddServiceEndpoint(typeof(stub::BelneZo.LiveService.Service1Soap), new BasicHttpBinding { MaxReceivedMessageSize = int.MaxValue }, "");
-            host.Open();
-            return host;
+            host.Abort();
+            host = null;
         }
 
         public FormDriver(string email)
@@ -55,6 +51,12 @@ namespace BelneZoTests
             new Log.Log(LogFolder, "");
             timer.Tick += AnswerModals;
             timer.Start();
+            if (host == null)
+            {
+                host = new ServiceHost(Service, new Uri(ServiceUrl));
+                host.AddServiceEndpoint(typeof(stub::BelneZo.LiveService.Service1Soap), new BasicHttpBinding { MaxReceivedMessageSize = int.MaxValue }, "");
+                host.Open();
+            }
             var data = Service.GetType().GetField("data", Members);
             data.SetValue(Service, data.GetValue(new stub::LiveService.OrderService(Seed)));
             typeof(FrmCustomerOrders).Assembly.GetType("BelneZo.Common").GetField("Username").SetValue(null, email);

@@ -21,5 +21,24 @@ namespace BelneZoTests
                 }
             }
         }
+
+        [Fact]
+        public void AFailedCall_IsReportedAndLogged_OnlyWhenTheConnectionCheckAnswers()
+        {
+            using (var ui = new FormDriver("bob@example.com"))
+            {
+                FormDriver.Data.Tables["Accounts"].Columns.Remove("NAME");
+                ui.Start();
+                Assert.Equal("Something went wrong, please contact the application owner", ui.Messages.Single());
+                Assert.Contains("| E | BelneZo | Customer Orders | LoadAccount ==> LoadAccount:CommunicationException", ui.Logged());
+            }
+            using (var ui = new FormDriver("bob@example.com"))
+            {
+                FormDriver.StopService();
+                ui.Start();
+                Assert.Empty(ui.Messages);
+                Assert.Equal("", ui.Logged());
+            }
+        }
     }
 }
