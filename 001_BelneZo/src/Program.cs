@@ -11,6 +11,10 @@ namespace BelneZo
         [STAThread]
         static void Main(string[] args)
         {
+            // Under Mono a service call made on the UI thread now and then waits for a continuation
+            // posted back to that same, blocked thread, until it times out; the forms use no
+            // asynchronous code, so they run without a synchronization context.
+            WindowsFormsSynchronizationContext.AutoInstall = false;
             Application.EnableVisualStyles();
             Application.SetCompatibleTextRenderingDefault(false);
             // Log's own folder lookup cuts paths at "\" only; handing it the program's folder makes

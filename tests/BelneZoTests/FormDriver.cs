@@ -43,9 +43,7 @@ namespace BelneZoTests
 
         public FormDriver(string email)
         {
-            // Under Mono, a service call made on a thread with the forms' synchronization context
-            // now and then waits for a continuation posted to that same, blocked thread, until it
-            // times out. The forms use no asynchronous code, so the tests run them without one.
+            // As Program.Main does: no synchronization context for the forms.
             WindowsFormsSynchronizationContext.AutoInstall = false;
             System.Threading.SynchronizationContext.SetSynchronizationContext(null);
             new Log.Log(LogFolder, "");
