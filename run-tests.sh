@@ -7,8 +7,4 @@ export MONO_IOMAP=all
 dotnet build BelneZo.sln -nologo -v q
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 runner="$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
-# One process each: after the libraries' tests, calls to the in-process order service time out.
-status=0
-mono "$runner" tests/LibraryTests/bin/Debug/net48/LibraryTests.dll || status=1
-xvfb-run -a mono "$runner" tests/BelneZoTests/bin/Debug/net48/BelneZoTests.dll -noshadow || status=1
-exit $status
+xvfb-run -a mono "$runner" tests/LibraryTests/bin/Debug/net48/LibraryTests.dll tests/BelneZoTests/bin/Debug/net48/BelneZoTests.dll -noshadow
