@@ -60,7 +60,6 @@ namespace LiveService
             var result = table.Clone();
             foreach (var row in rows)
                 result.ImportRow(row);
-            result.TableName = table.TableName;
             return result.DefaultView.ToTable(table.TableName, false, columns.Split(' '));
         }
 

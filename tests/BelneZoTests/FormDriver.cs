@@ -25,6 +25,7 @@ namespace BelneZoTests
         private static readonly string Seed = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Seed.xml");
         /// <summary>One stand-in serves the run; each test puts its data back to the seed.</summary>
         public static readonly stub::LiveService.OrderService Service = new stub::LiveService.OrderService(Seed);
+        private static readonly FieldInfo DataField = Service.GetType().GetField("data", Members);
         private static ServiceHost host;
         private readonly Queue<Action<Form>> answers = new Queue<Action<Form>>();
         private readonly HashSet<Form> seen = new HashSet<Form>();
@@ -55,15 +56,14 @@ namespace BelneZoTests
                 host.AddServiceEndpoint(typeof(stub::BelneZo.LiveService.Service1Soap), new BasicHttpBinding { MaxReceivedMessageSize = int.MaxValue }, "");
                 host.Open();
             }
-            var data = Service.GetType().GetField("data", Members);
-            data.SetValue(Service, data.GetValue(new stub::LiveService.OrderService(Seed)));
+            DataField.SetValue(Service, DataField.GetValue(new stub::LiveService.OrderService(Seed)));
             typeof(FrmCustomerOrders).Assembly.GetType("BelneZo.Common").GetField("Username").SetValue(null, email);
         }
 
         /// <summary>The stand-in's tables, as the service holds them.</summary>
         public static DataSet Data
         {
-            get { return (DataSet) Service.GetType().GetField("data", Members).GetValue(Service); }
+            get { return (DataSet) DataField.GetValue(Service); }
         }
 
         public FrmCustomerOrders Start()
