@@ -638,14 +638,14 @@ Public Class MSSqlHelper
                     retVal = sqlCon.Database
                     Exit Select
                 Case ConnectionParams.UserID
-                    retVal = sqlCon.DataSource
+                    retVal = New SqlClient.SqlConnectionStringBuilder(conStr).UserID
                     Exit Select
                 Case ConnectionParams.Password
-                    retVal = sqlCon.DataSource
+                    retVal = New SqlClient.SqlConnectionStringBuilder(conStr).Password
 
                     Exit Select
                 Case ConnectionParams.IntegratedSecurity
-                    retVal = sqlCon.DataSource
+                    retVal = New SqlClient.SqlConnectionStringBuilder(conStr).IntegratedSecurity
                     Exit Select
             End Select
             Return retVal

@@ -95,10 +95,13 @@ Public Class DalTests
     End Sub
 
     <Fact>
-    Public Sub MSSqlHelper_GetDatabaseServerCredentials_ReadsServerAndDatabase()
-        Dim conStr As String = "Data Source=orders-db;Initial Catalog=Orders;User ID=app;Password=secret"
+    Public Sub MSSqlHelper_GetDatabaseServerCredentials_ReadsEachPart()
+        Dim conStr As String = "Data Source=orders-db;Initial Catalog=Orders;User ID=app;Password=secret;Integrated Security=True"
         Assert.Equal("orders-db", DAL.MSSqlHelper.GetDatabaseServerCredentials(conStr, DAL.MSSqlHelper.ConnectionParams.ServerName))
         Assert.Equal("Orders", DAL.MSSqlHelper.GetDatabaseServerCredentials(conStr, DAL.MSSqlHelper.ConnectionParams.DatabaseName))
+        Assert.Equal("app", DAL.MSSqlHelper.GetDatabaseServerCredentials(conStr, DAL.MSSqlHelper.ConnectionParams.UserID))
+        Assert.Equal("secret", DAL.MSSqlHelper.GetDatabaseServerCredentials(conStr, DAL.MSSqlHelper.ConnectionParams.Password))
+        Assert.Equal("True", DAL.MSSqlHelper.GetDatabaseServerCredentials(conStr, DAL.MSSqlHelper.ConnectionParams.IntegratedSecurity))
     End Sub
 
     <Fact>
