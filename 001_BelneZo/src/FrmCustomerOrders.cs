@@ -226,10 +226,13 @@ namespace BelneZo
                         res = MessageBox.Show("Do you want to clear order list?", "Customer Order",
                             MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2);
                         if (res == DialogResult.Yes)
+                        {
                             GrdMaterialDetail.DataSource = null;
-                        // LoadSOPGrid itself sets the grid source to null and binds a freshly
-                        // built empty order table.
-                        LoadSOPGrid();
+                            // LoadSOPGrid itself sets the grid source to null and binds a freshly
+                            // built empty order table.
+                            LoadSOPGrid();
+                            MainTabclearText();
+                        }
                     }
                     if (result == DialogResult.No)
                         return;
@@ -354,7 +357,7 @@ namespace BelneZo
                                 MessageBox.Show("Order transmit successful.", "Customer Order");
                                 LoadOrder();
                                 // Searches the reloaded history for the row with the same request
-                                // number, so the selection returns to the order just transmitted.
+                                // number, so the order just transmitted becomes the current row.
                                 int rowIndx = -1;
                                 foreach (DataGridViewRow row in DgvOrderNoSubmit.Rows)
                                 {
@@ -364,6 +367,7 @@ namespace BelneZo
                                         break;
                                     }
                                 }
+                                DgvOrderNoSubmit.CurrentCell = DgvOrderNoSubmit.Rows[rowIndx].Cells["REQUEST_NO"];
                                 DgvOrderNoSubmit.ClearSelection();
                                 DgvOrderNoSubmit.Rows[rowIndx].Selected = true;
                                 // LoadSOPGridSubmite shows the Save and Transmit buttons only

@@ -207,15 +207,15 @@ namespace BelneZo
                         }
                         // Only the filled slots are joined, so unused array entries add nothing.
                         string messages = String.Join(Environment.NewLine, message, 0, msgcount);
-                        // With no unavailable rows the joined text is empty and the form's
-                        // DialogResult becomes OK, which closes the form when it was shown as a
-                        // dialog. Any unavailable row keeps the form open and shows the list
-                        // instead.
+                        // Any unavailable rows are listed first. When dt holds moved rows the
+                        // form's DialogResult becomes OK, which closes the form when it was shown
+                        // as a dialog, so they go into the order. With only unavailable rows the
+                        // form stays open.
                         if (messages.Length > 2)
                         {
                             MessageBox.Show(messages, "Product");
                         }
-                        else
+                        if (dt.Rows.Count > 0)
                         {
                             this.DialogResult = DialogResult.OK;
                         }

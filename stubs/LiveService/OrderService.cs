@@ -196,10 +196,12 @@ namespace LiveService
             string DgvOrderSubmit_VatAmount, string DgvOrderSubmit_TotalAmount, string TotalNetAmount_Submit,
             string TotalVat_Submit, string TotalGrossAmount_Submit, string Status, string StockLimit)
         {
-            var row = string.IsNullOrEmpty(DgvOrderSubmit_Id)
-                ? null
-                : Find("Lines", "CUSTOMER_NO", AccountSubmit, "REQUEST_NO", DgvOrderNoSubmit_RequestNo, "Id", DgvOrderSubmit_Id)
-                    .FirstOrDefault();
+            // A line added on the history tab has no Id until the lines are loaded again: it is found by its part
+            // number, which the program allows once per order.
+            var row = (string.IsNullOrEmpty(DgvOrderSubmit_Id)
+                ? Find("Lines", "CUSTOMER_NO", AccountSubmit, "REQUEST_NO", DgvOrderNoSubmit_RequestNo, "CATALOG_NO", DgvOrderSubmit_PartNo)
+                : Find("Lines", "CUSTOMER_NO", AccountSubmit, "REQUEST_NO", DgvOrderNoSubmit_RequestNo, "Id", DgvOrderSubmit_Id))
+                .FirstOrDefault();
             if (row == null)
                 return SaveMainTab(DgvOrderNoSubmit_RequestNo, AccountSubmit, DgvOrderSubmit_PartNo, DgvOrderSubmit_Description,
                     DgvOrderSubmit_Available, DgvOrderSubmit_Qty, DgvOrderSubmit_Price, DgvOrderSubmit_NetAmount,
@@ -211,9 +213,12 @@ namespace LiveService
             return true;
         }
 
+        private const string NotTransmitted = "Not Transmitted";
+
+        /// <summary>Only an order that is still "Not Transmitted" loses lines or its header.</summary>
         public bool DeleteSubmitted(string AccountNoSubmitted, string DgvOrderNoSubmit_RequestNo, string DgvOrderSubmited_Id)
         {
-            if (Find("Headers", "CUSTOMER_NO", AccountNoSubmitted, "REQUEST_NO", DgvOrderNoSubmit_RequestNo).Length == 0)
+            if (Find("Headers", "CUSTOMER_NO", AccountNoSubmitted, "REQUEST_NO", DgvOrderNoSubmit_RequestNo, "STATUS", NotTransmitted).Length == 0)
                 return false;
             Delete(Find("Lines", "CUSTOMER_NO", AccountNoSubmitted, "REQUEST_NO", DgvOrderNoSubmit_RequestNo, "Id", DgvOrderSubmited_Id));
             return true;
@@ -221,7 +226,7 @@ namespace LiveService
 
         public bool DeleteSubmittedAll(string AccountNoSubmitted, string DgvOrderNoSubmit_RequestNo)
         {
-            if (Find("Headers", "CUSTOMER_NO", AccountNoSubmitted, "REQUEST_NO", DgvOrderNoSubmit_RequestNo).Length == 0)
+            if (Find("Headers", "CUSTOMER_NO", AccountNoSubmitted, "REQUEST_NO", DgvOrderNoSubmit_RequestNo, "STATUS", NotTransmitted).Length == 0)
                 return false;
             Delete(Find("Lines", "CUSTOMER_NO", AccountNoSubmitted, "REQUEST_NO", DgvOrderNoSubmit_RequestNo));
             return true;
@@ -229,7 +234,7 @@ namespace LiveService
 
         public bool DeleteSubmitHeader(string AccountNoSubmit, string DgvOrderNoSubmit_RequestNo)
         {
-            return Delete(Find("Headers", "CUSTOMER_NO", AccountNoSubmit, "REQUEST_NO", DgvOrderNoSubmit_RequestNo));
+            return Delete(Find("Headers", "CUSTOMER_NO", AccountNoSubmit, "REQUEST_NO", DgvOrderNoSubmit_RequestNo, "STATUS", NotTransmitted));
         }
 
         public bool OrderStoredPro(string RequestNoGen)

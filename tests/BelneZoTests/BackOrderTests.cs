@@ -67,32 +67,35 @@ namespace BelneZoTests
                     ((CheckBox) grid.Controls.Find("checkboxHeader", true)[0]).Checked = true;
                     ticked = grid.Rows.Cast<DataGridViewRow>().Count(r => Convert.ToBoolean(r.Cells[0].Value));
                     ui.CallOn(f, "btn_MoveOrder_Click", null, null);
-                    grid[0, 1].Value = true;
+                    // A move that leaves the dialog open fails the test below instead of hanging it.
+                    if (f.DialogResult == DialogResult.None)
+                        f.DialogResult = DialogResult.Cancel;
+                });
+                ui.Answer(DialogResult.Yes, DialogResult.OK);
+                ui.SelectAccount(1);
+                Assert.Equal(new[] { new object[] { "COMPRESSION TEE 22MM", "Y", 3.75m }, new object[] { "FLUX PASTE 100G", "N", 6m } }, shown);
+                Assert.Equal(2, ticked);
+                // The unavailable product is listed and stays back-ordered; the available one moves into the order.
+                Assert.Equal("Product Not Available" + Environment.NewLine + "(1) FLUX PASTE 100G", ui.Messages[1]);
+                var line = ui.Grid("GrdMaterialDetail").Rows.Cast<DataGridViewRow>().Single();
+                Assert.Equal(new object[] { "COMPRESSION TEE 22MM", 1, 3.75f, 4.5f },
+                    new[] { "Description", "Qty", "Price", "TotalAmount" }.Select(c => line.Cells[c].Value));
+                Assert.Equal(new object[] { "P-1005" }, FormDriver.Service.BackOrderBind("C1001").Rows.Cast<DataRow>().Select(r => r["CATALOG_NO"]));
+
+                ui.Then(f =>
+                {
+                    var grid = ui.Get<DataGridView>("dgvBackOrder", f);
+                    grid[0, 0].Value = true;
                     ui.CallOn(f, "btn_Delete_Click", null, null);
                     left = grid.Rows.Count;
                     f.DialogResult = DialogResult.Cancel;
                 });
-                ui.Answer(DialogResult.Yes, DialogResult.OK, DialogResult.Yes, DialogResult.OK);
-                ui.SelectAccount(1);
-                Assert.Equal(new[] { new object[] { "COMPRESSION TEE 22MM", "Y", 3.75m }, new object[] { "FLUX PASTE 100G", "N", 6m } }, shown);
-                Assert.Equal(2, ticked);
-                Assert.Equal("Product Not Available" + Environment.NewLine + "(1) FLUX PASTE 100G", ui.Messages[1]);
-                Assert.Equal("product deleted.", ui.Messages[3]);
-                Assert.Equal(0, left);
-                Assert.Equal(0, ui.Grid("GrdMaterialDetail").Rows.Count);
-
-                FormDriver.Service.BackOrderInsurt("C1001", "P-1007", "COMPRESSION TEE 22MM", "N", "3.50", "10", "20", "0");
-                ui.Then(f =>
-                {
-                    ui.Get<DataGridView>("dgvBackOrder", f)[0, 0].Value = true;
-                    ui.CallOn(f, "btn_MoveOrder_Click", null, null);
-                });
-                ui.Answer(DialogResult.Yes);
+                ui.Answer(DialogResult.Yes, DialogResult.OK);
                 ui.Get<Button>("Btn_BackOrder").PerformClick();
-                var line = ui.Grid("GrdMaterialDetail").Rows.Cast<DataGridViewRow>().Single();
-                Assert.Equal(new object[] { "COMPRESSION TEE 22MM", 1, 3.75f, 4.5f },
-                    new[] { "Description", "Qty", "Price", "TotalAmount" }.Select(c => line.Cells[c].Value));
+                Assert.Equal("product deleted.", ui.Messages.Last());
+                Assert.Equal(0, left);
                 Assert.Equal(0, FormDriver.Service.BackOrderBind("C1001").Rows.Count);
+                Assert.Equal(1, ui.Grid("GrdMaterialDetail").Rows.Count);
             }
         }
     }

@@ -70,6 +70,12 @@ namespace BelneZoTests
                 Assert.Equal("Order saved.", ui.Messages.Last());
                 Assert.Equal(new[] { "P-1001 3 45", "P-1003 1 5.04" },
                     FormDriver.Lines("C2001", 1002).Select(l => l["CATALOG_NO"] + " " + l["QUANTITY"] + " " + l["TOTAL_AMOUNT"]));
+                // Transmitting right after the save updates the added line, which has no Id yet, instead of adding it again.
+                ui.Answer(DialogResult.Yes, DialogResult.OK);
+                ui.Get<Button>("btnTransmit_Submit").PerformClick();
+                Assert.Equal("Order transmit successful.", ui.Messages.Last());
+                Assert.Equal(new[] { "P-1001 Transmitted", "P-1003 Transmitted" },
+                    FormDriver.Lines("C2001", 1002).Select(l => l["CATALOG_NO"] + " " + l["STATUS"]));
             }
         }
 
@@ -157,13 +163,17 @@ namespace BelneZoTests
             using (var ui = new FormDriver("bob@example.com"))
             {
                 FormDriver.SavedOrder("C2001", 1002, "P-1001");
+                FormDriver.SavedOrder("C2001", 1003, "P-1004");
                 ui.Start();
                 ui.OpenOrder(0, 1002);
                 ui.Answer(DialogResult.Yes, DialogResult.OK);
                 ui.Get<Button>("btnTransmit_Submit").PerformClick();
                 Assert.Equal("Order transmit successful.", ui.Messages.Last());
-                Assert.Equal("Transmitted", FormDriver.Service.LoadOrderSubmit("C2001").Rows[0]["STATUS"]);
+                Assert.Equal(new[] { "1003 Not Transmitted", "1002 Transmitted" },
+                    FormDriver.Service.LoadOrderSubmit("C2001").Rows.Cast<DataRow>().Select(r => r["REQUEST_NO"] + " " + r["STATUS"]));
                 Assert.Equal("Transmitted", FormDriver.Lines("C2001", 1002).Single()["STATUS"]);
+                // The transmitted order, below the top row, stays the current one and can no longer be changed.
+                Assert.Equal(1002, ui.Grid("DgvOrderNoSubmit").CurrentRow.Cells["REQUEST_NO"].Value);
                 Assert.False(ui.Get<Button>("btnTransmit_Submit").Visible);
             }
         }
@@ -181,6 +191,12 @@ namespace BelneZoTests
                 Assert.Equal("Order deleted.", ui.Messages.Last());
                 Assert.Equal(new object[] { 1001 }, FormDriver.Service.LoadOrderSubmit("C1001").Rows.Cast<DataRow>().Select(r => r["REQUEST_NO"]));
                 Assert.Empty(FormDriver.Lines("C1001", 1002));
+                // The Delete key makes no status check of its own: the service refuses the invoiced order.
+                ui.Answer(DialogResult.Yes, DialogResult.OK);
+                ui.MoveTo(ui.Grid("DgvOrderNoSubmit"), 0, "REQUEST_DATE");
+                ui.Press(ui.Grid("DgvOrderNoSubmit"), Keys.Delete);
+                Assert.Equal("Unbale to delete order", ui.Messages.Last());
+                Assert.Equal(2, FormDriver.Lines("C1001", 1001).Length);
             }
         }
     }

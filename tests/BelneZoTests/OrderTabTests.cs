@@ -223,10 +223,14 @@ namespace BelneZoTests
             {
                 ui.Start();
                 ui.AddProduct("P-1001");
+                ui.Answer(DialogResult.Yes, DialogResult.No);
+                ui.Get<Button>("Btncancel").PerformClick();
+                Assert.Equal(1, ui.Grid("GrdMaterialDetail").Rows.Count);
                 ui.Answer(DialogResult.Yes, DialogResult.Yes);
                 ui.Get<Button>("Btncancel").PerformClick();
-                Assert.Equal(new[] { "Do you want to cance?", "Do you want to clear order list?" }, ui.Messages);
+                Assert.Equal(new[] { "Do you want to cance?", "Do you want to clear order list?", "Do you want to cance?", "Do you want to clear order list?" }, ui.Messages);
                 Assert.Equal(0, ui.Grid("GrdMaterialDetail").Rows.Count);
+                Assert.Equal(new[] { "", "", "" }, ui.Footer(Totals));
             }
         }
 
