@@ -209,12 +209,13 @@ Public Class GeneralHelper
                 cmd.Connection = Con
                 cmd.CommandText = SqlQuery
                 cmd.CommandType = CommandType.Text
-                dr = cmd.ExecuteReader()
+                dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
                 GetDatareader = dr
             End If
         Catch ex As Exception
             GetDatareader = Nothing
             Log.Log.WriteLog(ex.ToString, EventLogEntryType.Error)
+            CheckConnection("c"c)
         Finally
         End Try
     End Function
@@ -230,12 +231,13 @@ Public Class GeneralHelper
                 If SqlParams IsNot Nothing AndAlso SqlParams.Length > 0 Then
                     cmd.Parameters.AddRange(SqlParams)
                 End If
-                dr = cmd.ExecuteReader()
+                dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
                 GetDatareader = dr
             End If
         Catch ex As Exception
             GetDatareader = Nothing
             Log.Log.WriteLog(ex.ToString, EventLogEntryType.Error)
+            CheckConnection("c"c)
         Finally
         End Try
     End Function

@@ -318,14 +318,15 @@ Public Class MSSqlHelper
                 SetCommand(cmd, SqlQuery)
                 cmd.CommandType = CommandType.Text
                 ' The connection is left open because the reader needs it while the caller reads,
-                ' which is why the Finally block is empty. Closing the reader does not close the
-                ' connection here; it stays open until a later method on this instance closes it.
-                dr = cmd.ExecuteReader()
+                ' which is why the Finally block is empty. Closing the reader closes the connection,
+                ' and a failure closes it in the Catch.
+                dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
                 GetDatareader = dr
             End If
         Catch ex As Exception
             GetDatareader = Nothing
             Log.Log.WriteLog(ex.ToString, EventLogEntryType.Error)
+            CheckConnection("c")
         Finally
 
         End Try
@@ -351,12 +352,13 @@ Public Class MSSqlHelper
                 End If
                 cmd.CommandType = SqlCommandType
                 If (SqlParams IsNot Nothing AndAlso SqlParams.Length > 0) Then cmd.Parameters.AddRange(SqlParams)
-                dr = cmd.ExecuteReader()
+                dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
                 GetDatareader = dr
             End If
         Catch ex As Exception
             GetDatareader = Nothing
             Log.Log.WriteLog(ex.ToString, EventLogEntryType.Error)
+            CheckConnection("c")
         Finally
 
         End Try

@@ -181,9 +181,9 @@ Public Class MySqlHelper
         End Try
     End Function
     ''' <summary>
-    ''' The connection is left open so the reader can still be read after returning. The caller must
-    ''' close the reader. Any later call on this instance closes the connection in its Finally, and
-    ''' that also ends the reader.
+    ''' The connection is left open so the reader can still be read after returning; closing the
+    ''' reader closes it, as does a failure here. Any later call on this instance closes the
+    ''' connection in its Finally, and that also ends the reader.
     ''' </summary>
     Public Function GetDatareader(ByVal SqlQuery As String) As OleDb.OleDbDataReader
         Try
@@ -193,12 +193,13 @@ Public Class MySqlHelper
                 cmd.Connection = Con
                 cmd.CommandText = SqlQuery
                 cmd.CommandType = CommandType.Text
-                dr = cmd.ExecuteReader
+                dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
                 GetDatareader = dr
             End If
         Catch ex As Exception
             GetDatareader = Nothing
             Log.Log.WriteLog(ex.ToString, EventLogEntryType.Error)
+            CheckConnection("c"C)
         Finally
         End Try
     End Function
@@ -211,12 +212,13 @@ Public Class MySqlHelper
                 cmd.CommandText = Sql
                 cmd.CommandType = CommandType
                 If Not SqlParams Is Nothing AndAlso SqlParams.Length > 0 Then cmd.Parameters.AddRange(SqlParams)
-                dr = cmd.ExecuteReader
+                dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
                 GetDatareader = dr
             End If
         Catch ex As Exception
             GetDatareader = Nothing
             Log.Log.WriteLog(ex.ToString, EventLogEntryType.Error)
+            CheckConnection("c"C)
         Finally
         End Try
     End Function

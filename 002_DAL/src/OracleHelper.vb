@@ -267,16 +267,17 @@ Public Class OracleHelper
                 cmd.Connection = Me.Con
                 Call SetCommand(cmd, OracleQuery)
                 cmd.CommandType = CommandType.Text
-                ' The connection stays open because the reader needs it. Any other method on this
-                ' instance closes the shared connection when it finishes, so read this reader to
-                ' the end before calling one, and close it afterwards.
-                dr = cmd.ExecuteReader
+                ' The connection stays open because the reader needs it, until the reader is closed.
+                ' Any other method on this instance closes the shared connection when it finishes,
+                ' so read this reader to the end before calling one, and close it afterwards.
+                dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
                 GetDatareader = dr
             End If
         Catch ex As Exception
-            ' No Finally here; closing the connection would invalidate the returned reader.
+            ' Only a failure closes the connection here; a Finally would invalidate the returned reader.
             GetDatareader = Nothing
             Log.Log.WriteLog(ex.ToString, EventLogEntryType.Error)
+            CheckConnection("c")
         Finally
         End Try
     End Function
@@ -302,12 +303,13 @@ Public Class OracleHelper
                     cmd.Parameters.AddRange(OracleParams)
                 End If
                 ' As above, the connection stays open for the caller to read from.
-                dr = cmd.ExecuteReader
+                dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
                 GetDatareader = dr
             End If
         Catch ex As Exception
             GetDatareader = Nothing
             Log.Log.WriteLog(ex.ToString, EventLogEntryType.Error)
+            CheckConnection("c")
         Finally
         End Try
     End Function

@@ -129,9 +129,10 @@ Public Class Log
                 Directory.CreateDirectory(Path)
             End If
             Dim currentDate As DateTime = System.DateTime.Now
-            ' FileName is recomputed from today's date on every write, replacing any name set
-            ' through the constructor or property. Entries roll to a new file each day.
-            FileName = currentDate.ToString("dd-MMM-yyyy") & ".log"
+            ' An empty or date-based FileName, such as the default constructor sets, is renamed
+            ' to today's date on every write, so those entries roll to a new file each day. Any
+            ' other name set through the constructor or property is kept.
+            If String.IsNullOrEmpty(FileName) OrElse FileName Like "##-*-####.log" Then FileName = currentDate.ToString("dd-MMM-yyyy") & ".log"
             If Not File.Exists(Path & "\" & FileName) Then
                 ' This creates an empty file, and Using releases the handle before AppendAllText
                 ' reopens it.

@@ -92,8 +92,8 @@ Namespace Oracle.DataAccess.Client
             End Get
         End Property
 
-        Public Function ExecuteReader() As OracleDataReader
-            Return New OracleDataReader(Inner.ExecuteReader())
+        Public Function ExecuteReader(ByVal behavior As CommandBehavior) As OracleDataReader
+            Return New OracleDataReader(Inner.ExecuteReader(behavior))
         End Function
 
         Public Function ExecuteScalar() As Object

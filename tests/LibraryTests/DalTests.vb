@@ -11,7 +11,7 @@ Public Class DalTests
 
     Public Sub New()
         Directory.CreateDirectory(LogFolder)
-        Dim unused As New Log.Log(LogFolder, "ignored.log")
+        Dim unused As New Log.Log(LogFolder, "")
         Helper.InsUpdtDel("DROP TABLE IF EXISTS dal_items")
         Helper.InsUpdtDel("CREATE TABLE dal_items (id integer PRIMARY KEY, name varchar(40), qty integer)")
         Helper.InsUpdtDel("INSERT INTO dal_items VALUES (1, 'washer', 5), (2, 'valve', 12)")
@@ -44,7 +44,8 @@ Public Class DalTests
     End Sub
 
     <Fact>
-    Public Sub GetDatareader_LeavesTheConnectionOpenForReading()
+    Public Sub GetDatareader_ReadsRows_AndClosingItOrAFailureClosesTheConnection()
+        Dim connection As OracleConnection = CType(GetType(DAL.OracleHelper).GetField("Con", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Helper), OracleConnection)
         Dim reader As OracleDataReader = Helper.GetDatareader("SELECT name FROM dal_items ORDER BY id")
         Dim read As New List(Of String)
         While reader.Read()
@@ -52,6 +53,10 @@ Public Class DalTests
         End While
         reader.Close()
         Assert.Equal({"washer", "valve"}, read)
+        Assert.Equal(ConnectionState.Closed, connection.State)
+        Dim params() As OracleParameter = {New OracleParameter("id", 1)}
+        Assert.Null(Helper.GetDatareader("SELECT name FROM no_such_table WHERE id = :id", CommandType.Text, params))
+        Assert.Equal(ConnectionState.Closed, connection.State)
     End Sub
 
     <Fact>

@@ -16,7 +16,7 @@ Public Class LogTests
     <Fact>
     Public Sub WriteLog_AppendsDatedTypedEntryToTheDaysFileInTheLogFolder()
         Dim folder As String = NewFolder()
-        Dim unused As New Log.Log(folder, "ignored.log")
+        Dim unused As New Log.Log(folder, "")
         Log.Log.WriteLog("first")
         Log.Log.WriteLog("second", EventLogEntryType.Error)
         Dim lines As String() = TodaysLines(folder)
@@ -28,7 +28,7 @@ Public Class LogTests
     <Fact>
     Public Sub WriteLog_WithCaller_AddsAppFormAndFunction()
         Dim folder As String = NewFolder()
-        Dim unused As New Log.Log(folder, "ignored.log")
+        Dim unused As New Log.Log(folder, "")
         Log.Log.WriteLog("failed", "btnSave_Click", "Customer Orders", "BelneZo", EventLogEntryType.Warning)
         Assert.Matches("^\d{2}-\w{3}-\d{4} \d{2}:\d{2}:\d{2} \| W \| BelneZo \| Customer Orders \| btnSave_Click ==> failed$", TodaysLines(folder).Single())
     End Sub
@@ -43,15 +43,15 @@ Public Class LogTests
     End Sub
 
     <Fact>
-    Public Sub NewLog_MovesLaterEntriesToTheGivenFolder()
+    Public Sub NewLog_MovesLaterEntriesToTheGivenFolderAndFile()
         Dim first As String = NewFolder()
         Dim second As String = NewFolder()
-        Dim unused As New Log.Log(first, "ignored.log")
+        Dim unused As New Log.Log(first, "")
         Log.Log.WriteLog("to the first")
-        unused = New Log.Log(second, "ignored.log")
+        unused = New Log.Log(second, "orders.log")
         Log.Log.WriteLog("to the second")
         Assert.Equal(" ==> to the first", TodaysLines(first).Single().Substring(24))
-        Assert.Equal(" ==> to the second", TodaysLines(second).Single().Substring(24))
+        Assert.Equal(" ==> to the second", File.ReadAllLines(System.IO.Path.Combine(second, "Log", "orders.log")).Single().Substring(24))
     End Sub
 
 End Class
