@@ -368,7 +368,7 @@ namespace BelneZo
             this.GrdSearchSubmit.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect;
             this.GrdSearchSubmit.Size = new System.Drawing.Size(317, 124);
             this.GrdSearchSubmit.TabIndex = 155;
-            this.GrdSearchSubmit.CellMouseClick +=
+            this.GrdSearchSubmit.CellMouseDoubleClick +=
                 new System.Windows.Forms.DataGridViewCellMouseEventHandler(this.GrdSearchSubmit_CellMouseDoubleClick);
             this.GrdSearchSubmit.KeyDown += new System.Windows.Forms.KeyEventHandler(this.GrdSearchSubmit_KeyDown);
             // 

@@ -296,14 +296,14 @@ namespace BelneZo
                     if (result == DialogResult.Yes)
                     {
                         Cursor.Current = Cursors.WaitCursor;
-                        // isSaved is overwritten for each line sent. After the loop it holds the
-                        // outcome of the last "Not Transmitted" line, and earlier failures show
-                        // only their own message.
+                        // The loop stops at the first line that fails, so after it isSaved is
+                        // true only when every "Not Transmitted" line was sent.
                         var isSaved = false;
                         bool up = false;
                         const string TransmittedStatus = "Transmitted";
                         // The header status is changed first. If UpSubmitStatus returns false, no
-                        // line is sent and "Order Transmit Failed." is shown.
+                        // line is sent and "Order Transmit Failed." is shown. A failed line sets
+                        // it back to "Not Transmitted", so the order can be transmitted again.
                         up = WebService.UpSubmitStatus(
                             Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value),
                             cmb_AccountNoSubmited.Text.ToString(),
@@ -339,6 +339,11 @@ namespace BelneZo
                                     if (!isSaved)
                                     {
                                         MessageBox.Show("Order transmit failed.", "Customer Order");
+                                        WebService.UpSubmitStatus(
+                                            Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value),
+                                            cmb_AccountNoSubmited.Text.ToString(),
+                                            Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["ID"].Value), "Not Transmitted");
+                                        break;
                                     }
                                 }
                             }
@@ -1494,10 +1499,13 @@ namespace BelneZo
 
         /// <summary>
         /// Uses KeyUp because the grid has already moved its current row while handling the arrow
-        /// key in KeyDown, so CurrentRow now names the newly reached request.
+        /// key in KeyDown, so CurrentRow now names the newly reached request. An empty grid has
+        /// no current row and nothing to load.
         /// </summary>
         private void DgvOrderNoSubmit_KeyUp(object sender, KeyEventArgs e)
         {
+            if (DgvOrderNoSubmit.CurrentRow == null)
+                return;
             if (e.KeyData == Keys.Down)
             {
                 LoadSOPGridSubmite(Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value));
@@ -2331,7 +2339,7 @@ namespace BelneZo
                             );
                         // When a line fails after earlier ones succeeded (m > 0), the saved lines
                         // are deleted and then the header. When the first line fails, only the
-                        // header is deleted.
+                        // header is deleted. No later line is sent.
                         if (!i)
                         {
                             MessageBox.Show("Order Not " + Message, "Customer Order");
@@ -2349,11 +2357,11 @@ namespace BelneZo
                                 t_DeleteHeader = WebService.DeleteSubmitHeader(Cmb_Account.Text.ToString(),
                                     Ordernumber);
                             }
+                            break;
                         }
                     }
-                    // The loop carries on after a failure, so i reflects the last line sent. Only
-                    // a true value there leads to the success message and the reset of the first
-                    // tab.
+                    // The loop stops at a failure, so i is true only when every line was saved.
+                    // Only then come the success message and the reset of the first tab.
                     if (i)
                     {
                         // Only a transmit runs OrderStoredPro. For request number 1234 the user
@@ -2556,8 +2564,11 @@ namespace BelneZo
                         var deleteheader = WebService.DeleteSubmitHeader(cmb_AccountNoSubmited.Text.ToString(),
                             Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value));
                         DgvOrderSubmited.DataSource = null;
+                        // Unbound first, so that an account left with no order shows none.
+                        DgvOrderNoSubmit.DataSource = null;
                         LoadOrder();
-                        LoadSOPGridSubmite(Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value));
+                        if (DgvOrderNoSubmit.CurrentRow != null)
+                            LoadSOPGridSubmite(Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value));
                     }
                     else
                     {
@@ -2611,8 +2622,13 @@ namespace BelneZo
                     // order failed." is shown and the grids keep their old contents.
                     if (deleted & deleteheader)
                     {
+                        // Both grids are unbound first, so that an account left with no order
+                        // shows none.
+                        DgvOrderNoSubmit.DataSource = null;
+                        DgvOrderSubmited.DataSource = null;
                         LoadOrder();
-                        LoadSOPGridSubmite(Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value));
+                        if (DgvOrderNoSubmit.CurrentRow != null)
+                            LoadSOPGridSubmite(Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value));
                         MessageBox.Show("Order deleted.", "Customer Order");
                     }
                     else
@@ -2947,7 +2963,7 @@ namespace BelneZo
                     Log.Log.WriteLog("LoadSOPGridSubmite:CommunicationException " + communicationEx,
                         MethodBase.GetCurrentMethod().Name, Text, Application.ProductName, EventLogEntryType.Error);
                 }
-                DgvOrderNoSubmit.Rows[SubmitcolumnIndex].Cells["ORDER_NO"].Selected = true;
+                DgvOrderNoSubmit.CurrentRow.Cells[SubmitcolumnIndex].Selected = true;
             }
             catch (Exception ex)
             {
@@ -3051,6 +3067,8 @@ namespace BelneZo
                         SetTotal();
                     }
                 }
+                // A form shown as a dialog is not disposed when it closes.
+                backOrder.Dispose();
             }
             catch (Exception ex)
             {

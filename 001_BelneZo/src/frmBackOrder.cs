@@ -109,10 +109,12 @@ namespace BelneZo
                     DialogResult result = MessageBox.Show("do you want to move selected prodcut?", "Customer Order", System.Windows.Forms.MessageBoxButtons.YesNo);
                     if (result == DialogResult.Yes)
                     {
-                        // Columns are cleared first so a second move on the same form does not add
-                        // columns that already exist, which DataTable rejects with an exception.
+                        // Rows and columns are cleared first so a second move on the same form does
+                        // not hand on the first move's rows, nor add columns that already exist,
+                        // which DataTable rejects with an exception.
                         if (dt.Columns.Count > 0)
                         {
+                            dt.Rows.Clear();
                             dt.Columns.Clear();
                         }
 
@@ -521,9 +523,11 @@ namespace BelneZo
                 DataTable dt1 = null;
                 for (int i = 0; i < dgvBackOrder.RowCount; i++)
                 {
-                    // A null description or an empty search result throws. The exception is
-                    // logged, so the remaining rows keep their bound values.
+                    // A row whose search finds nothing keeps its bound values; the rows after it
+                    // are still refreshed.
                     dt1 = WebService.SearchProduct(txb_AccountNoBack.Text.ToString(), dgvBackOrder.Rows[i].Cells["CATALOG_DESC"].Value.ToString());
+                    if (dt1.Rows.Count == 0)
+                        continue;
                     dgvBackOrder.Rows[i].Cells["Available"].Value = dt1.Rows[0]["Availiable"];
                     dgvBackOrder.Rows[i].Cells["LIST_PRICE"].Value = dt1.Rows[0]["Price"];
                     dgvBackOrder.Rows[i].Cells["Vat"].Value = dt1.Rows[0]["Vat"];

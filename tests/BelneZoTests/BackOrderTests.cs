@@ -64,6 +64,11 @@ namespace BelneZoTests
                 {
                     var grid = ui.Get<DataGridView>("dgvBackOrder", f);
                     shown = grid.Rows.Cast<DataGridViewRow>().Select(r => new[] { r.Cells["CATALOG_DESC"].Value, r.Cells["AVAILABLE"].Value, r.Cells["LIST_PRICE"].Value }).ToArray();
+                    // A move that fails on the way hands nothing on to the next one.
+                    grid[0, 0].Value = true;
+                    FormDriver.Data.Tables["BackOrders"].TableName = "Unreachable";
+                    ui.CallOn(f, "btn_MoveOrder_Click", null, null);
+                    FormDriver.Data.Tables["Unreachable"].TableName = "BackOrders";
                     ((CheckBox) grid.Controls.Find("checkboxHeader", true)[0]).Checked = true;
                     ticked = grid.Rows.Cast<DataGridViewRow>().Count(r => Convert.ToBoolean(r.Cells[0].Value));
                     ui.CallOn(f, "btn_MoveOrder_Click", null, null);
@@ -71,12 +76,12 @@ namespace BelneZoTests
                     if (f.DialogResult == DialogResult.None)
                         f.DialogResult = DialogResult.Cancel;
                 });
-                ui.Answer(DialogResult.Yes, DialogResult.OK);
+                ui.Answer(DialogResult.Yes, DialogResult.OK, DialogResult.Yes, DialogResult.OK);
                 ui.SelectAccount(1);
                 Assert.Equal(new[] { new object[] { "COMPRESSION TEE 22MM", "Y", 3.75m }, new object[] { "FLUX PASTE 100G", "N", 6m } }, shown);
                 Assert.Equal(2, ticked);
                 // The unavailable product is listed and stays back-ordered; the available one moves into the order.
-                Assert.Equal("Product Not Available" + Environment.NewLine + "(1) FLUX PASTE 100G", ui.Messages[1]);
+                Assert.Equal("Product Not Available" + Environment.NewLine + "(1) FLUX PASTE 100G", ui.Messages[3]);
                 var line = ui.Grid("GrdMaterialDetail").Rows.Cast<DataGridViewRow>().Single();
                 Assert.Equal(new object[] { "COMPRESSION TEE 22MM", 1, 3.75f, 4.5f },
                     new[] { "Description", "Qty", "Price", "TotalAmount" }.Select(c => line.Cells[c].Value));

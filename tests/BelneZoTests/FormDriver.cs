@@ -24,8 +24,8 @@ namespace BelneZoTests
         private static readonly string ServiceUrl = ConfigurationManager.AppSettings["ConnectionCheckUrl"];
         private static readonly string Seed = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Seed.xml");
         /// <summary>One stand-in serves the run; each test puts its data back to the seed.</summary>
-        public static readonly stub::LiveService.OrderService Service = new stub::LiveService.OrderService(Seed);
-        private static readonly FieldInfo DataField = Service.GetType().GetField("data", Members);
+        public static readonly RefusingService Service = new RefusingService(Seed);
+        private static readonly FieldInfo DataField = typeof(stub::LiveService.OrderService).GetField("data", Members);
         private static ServiceHost host;
         private readonly Queue<Action<Form>> answers = new Queue<Action<Form>>();
         private readonly HashSet<Form> seen = new HashSet<Form>();
@@ -57,6 +57,7 @@ namespace BelneZoTests
                 host.Open();
             }
             DataField.SetValue(Service, DataField.GetValue(new stub::LiveService.OrderService(Seed)));
+            Service.RefusedPart = null;
             typeof(FrmCustomerOrders).Assembly.GetType("BelneZo.Common").GetField("Username").SetValue(null, email);
         }
 
@@ -248,6 +249,33 @@ namespace BelneZoTests
             timer.Dispose();
             if (error != null)
                 throw new Exception("A modal window's answer failed", error);
+        }
+    }
+
+    /// <summary>The stand-in, except that it refuses every order line of RefusedPart, as the service may refuse any line.</summary>
+    [ServiceBehavior(InstanceContextMode = InstanceContextMode.Single, UseSynchronizationContext = false)]
+    public class RefusingService : stub::LiveService.OrderService, stub::BelneZo.LiveService.Service1Soap
+    {
+        public string RefusedPart;
+
+        public RefusingService(string seedFile) : base(seedFile)
+        {
+        }
+
+        public new bool SaveMainTab(string RequestNo, string AccountNo, string CatalogNo, string Catalog, string Available,
+            string Quantity, string ListPrice, string NetAmount, string Vat, string VatAmount, string TotalAmount,
+            string TotalNetAmount, string TotalVat, string TotalGrossAmount, string Status, string StockLimit)
+        {
+            return CatalogNo != RefusedPart && base.SaveMainTab(RequestNo, AccountNo, CatalogNo, Catalog, Available, Quantity,
+                ListPrice, NetAmount, Vat, VatAmount, TotalAmount, TotalNetAmount, TotalVat, TotalGrossAmount, Status, StockLimit);
+        }
+
+        public new bool SaveSubmitSelUpIn(string AccountSubmit, string RequestNo, string Available, string PartNo,
+            string Description, string Id, string Qty, string Price, string NetAmount, string Vat, string VatAmount,
+            string TotalAmount, string TotalNet, string TotalVat, string TotalGross, string Status, string StockLimit)
+        {
+            return PartNo != RefusedPart && base.SaveSubmitSelUpIn(AccountSubmit, RequestNo, Available, PartNo, Description, Id,
+                Qty, Price, NetAmount, Vat, VatAmount, TotalAmount, TotalNet, TotalVat, TotalGross, Status, StockLimit);
         }
     }
 }

@@ -25,6 +25,8 @@ namespace BelneZoTests
             {
                 FormDriver.SavedOrder("C1001", 1002, "P-1001");
                 ui.Start();
+                // An arrow key in the history grid before any account is chosen finds no order to load.
+                ui.Raise(ui.Grid("DgvOrderNoSubmit"), "OnKeyUp", new KeyEventArgs(Keys.Down));
                 ui.OpenOrder(1, 1002);
                 var orders = ui.Grid("DgvOrderNoSubmit");
                 Assert.Equal(new object[] { 1002, 1001 }, orders.Rows.Cast<DataGridViewRow>().Select(r => r.Cells["REQUEST_NO"].Value));
@@ -163,8 +165,16 @@ namespace BelneZoTests
             using (var ui = new FormDriver("bob@example.com"))
             {
                 FormDriver.SavedOrder("C2001", 1002, "P-1001");
-                FormDriver.SavedOrder("C2001", 1003, "P-1004");
+                FormDriver.SavedOrder("C2001", 1003, "P-1004", "P-1003");
                 ui.Start();
+                // A refused line ends the transmit as failed, and the order can be transmitted again.
+                FormDriver.Service.RefusedPart = "P-1004";
+                ui.OpenOrder(0, 1003);
+                ui.Answer(DialogResult.Yes, DialogResult.OK);
+                ui.Get<Button>("btnTransmit_Submit").PerformClick();
+                Assert.Equal("Order transmit failed.", ui.Messages.Last());
+                Assert.Equal("Not Transmitted", FormDriver.Service.LoadOrderSubmit("C2001").Rows[0]["STATUS"]);
+                FormDriver.Service.RefusedPart = null;
                 ui.OpenOrder(0, 1002);
                 ui.Answer(DialogResult.Yes, DialogResult.OK);
                 ui.Get<Button>("btnTransmit_Submit").PerformClick();

@@ -191,12 +191,20 @@ namespace BelneZoTests
                 ui.Get<Button>("BtnSave").PerformClick();
                 Assert.Equal("Please add product to order list.", ui.Messages.Single());
                 ui.AddProduct("P-1001");
+                ui.AddProduct("P-1004");
+                ui.AddProduct("P-1003");
+                // A refused middle line: the lines before it and the header go, no later line is sent, the order stays.
+                FormDriver.Service.RefusedPart = "P-1004";
+                ui.Answer(DialogResult.Yes);
+                ui.Get<Button>("BtnSave").PerformClick();
+                Assert.Equal(new[] { "Please add product to order list.", "Do you want to save this order?", "Order Not Saved" }, ui.Messages);
+                Assert.Equal(0, FormDriver.Data.Tables["Lines"].Select("CUSTOMER_NO = 'C2001'").Length);
                 FormDriver.Data.Tables["Headers"].Columns.Remove("REQUEST_NO");
                 ui.Answer(DialogResult.Yes);
                 ui.Get<Button>("BtnSave").PerformClick();
                 Assert.Equal("Order Not Saved", ui.Messages.Last());
                 Assert.Equal(0, FormDriver.Data.Tables["Headers"].Select("CUSTOMER_NO = 'C2001'").Length);
-                Assert.Equal(1, ui.Grid("GrdMaterialDetail").Rows.Count);
+                Assert.Equal(3, ui.Grid("GrdMaterialDetail").Rows.Count);
             }
         }
 
