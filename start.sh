@@ -9,4 +9,4 @@ mono stubs/LiveService/bin/Debug/net48/LiveService.exe &
 service=$!
 trap 'kill $service' EXIT
 for _ in $(seq 30); do curl -s -o /dev/null http://localhost:8731/Service1.asmx && break; sleep 1; done
-mono 001_BelneZo/src/bin/Debug/net48/BelneZo.exe "${1:-alice@example.com}"
+mono BelneZo/bin/Debug/net48/BelneZo.exe "${1:-alice@example.com}"
