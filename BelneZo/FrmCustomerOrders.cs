@@ -220,10 +220,9 @@ namespace BelneZo
                         MessageBoxButtons.YesNo);
                     if (result == DialogResult.Yes)
                     {
-                        DialogResult res = DialogResult.None;
                         // The clearing question puts its default on the second button (No), so
                         // pressing Enter answers No.
-                        res = MessageBox.Show("Do you want to clear order list?", "Customer Order",
+                        DialogResult res = MessageBox.Show("Do you want to clear order list?", "Customer Order",
                             MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2);
                         if (res == DialogResult.Yes)
                         {
@@ -306,7 +305,7 @@ namespace BelneZo
                         // it back to "Not Transmitted", so the order can be transmitted again.
                         up = WebService.UpSubmitStatus(
                             Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value),
-                            cmb_AccountNoSubmited.Text.ToString(),
+                            cmb_AccountNoSubmited.Text,
                             Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["ID"].Value), TransmittedStatus);
                         if (up)
                         {
@@ -320,7 +319,7 @@ namespace BelneZo
                                     // the three footer totals of the whole order. Every line
                                     // record therefore carries the same order totals, taken from
                                     // the text boxes that SetTotalSubmit keeps up to date.
-                                    isSaved = WebService.SaveSubmitSelUpIn(cmb_AccountNoSubmited.Text.ToString(),
+                                    isSaved = WebService.SaveSubmitSelUpIn(cmb_AccountNoSubmited.Text,
                                         Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value),
                                         Convert.ToString(DgvOrderSubmited.Rows[j].Cells["AVAILABLE"].Value),
                                         Convert.ToString(DgvOrderSubmited.Rows[j].Cells["CATALOG_NO"].Value),
@@ -332,16 +331,16 @@ namespace BelneZo
                                         Convert.ToString(DgvOrderSubmited.Rows[j].Cells["Vat"].Value),
                                         Convert.ToString(DgvOrderSubmited.Rows[j].Cells["Vat_Amount"].Value),
                                         Convert.ToString(DgvOrderSubmited.Rows[j].Cells["Total_Amount"].Value),
-                                        Txb_TotalNetAmount_Submitted.Text.ToString(),
-                                        Txb_TotalVat_Submitted.Text.ToString(),
-                                        Txb_TotalGrossAmount_Submitted.Text.ToString(), TransmittedStatus,
+                                        Txb_TotalNetAmount_Submitted.Text,
+                                        Txb_TotalVat_Submitted.Text,
+                                        Txb_TotalGrossAmount_Submitted.Text, TransmittedStatus,
                                         Convert.ToString(DgvOrderSubmited.Rows[j].Cells["STOCK_LIMIT"].Value));
                                     if (!isSaved)
                                     {
                                         MessageBox.Show("Order transmit failed.", "Customer Order");
                                         WebService.UpSubmitStatus(
                                             Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value),
-                                            cmb_AccountNoSubmited.Text.ToString(),
+                                            cmb_AccountNoSubmited.Text,
                                             Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["ID"].Value), "Not Transmitted");
                                         break;
                                     }
@@ -403,7 +402,7 @@ namespace BelneZo
                 // this form follow the same pattern.
                 if (MyHelperClass.CheckForInternetConnection())
                 {
-                    MessageBox.Show(Convert.ToString("Something went wrong, please contact the application owner"));
+                    MessageBox.Show("Something went wrong, please contact the application owner");
                     Log.Log.WriteLog("btnTransmit_Submit_Click:CommunicationException " + communicationEx,
                         MethodBase.GetCurrentMethod().Name, Text, Application.ProductName, EventLogEntryType.Error);
                 }
@@ -442,7 +441,7 @@ namespace BelneZo
                             // Transmitted" and with the current footer totals.
                             if (DgvOrderSubmited.Rows[j].Cells["STATUS"].Value.ToString() == "Not Transmitted")
                             {
-                                isSaved = WebService.SaveSubmitSelUpIn(cmb_AccountNoSubmited.Text.ToString(),
+                                isSaved = WebService.SaveSubmitSelUpIn(cmb_AccountNoSubmited.Text,
                                     Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value),
                                     Convert.ToString(DgvOrderSubmited.Rows[j].Cells["AVAILABLE"].Value),
                                     Convert.ToString(DgvOrderSubmited.Rows[j].Cells["CATALOG_NO"].Value),
@@ -454,9 +453,9 @@ namespace BelneZo
                                     Convert.ToString(DgvOrderSubmited.Rows[j].Cells["Vat"].Value),
                                     Convert.ToString(DgvOrderSubmited.Rows[j].Cells["Vat_Amount"].Value),
                                     Convert.ToString(DgvOrderSubmited.Rows[j].Cells["Total_Amount"].Value),
-                                    Txb_TotalNetAmount_Submitted.Text.ToString(),
-                                    Txb_TotalVat_Submitted.Text.ToString(),
-                                    Txb_TotalGrossAmount_Submitted.Text.ToString(), NotTransmittedStatus,
+                                    Txb_TotalNetAmount_Submitted.Text,
+                                    Txb_TotalVat_Submitted.Text,
+                                    Txb_TotalGrossAmount_Submitted.Text, NotTransmittedStatus,
                                     Convert.ToString(DgvOrderSubmited.Rows[j].Cells["STOCK_LIMIT"].Value));
                                 if (!isSaved)
                                 {
@@ -484,7 +483,7 @@ namespace BelneZo
             {
                 if (MyHelperClass.CheckForInternetConnection())
                 {
-                    MessageBox.Show(Convert.ToString("Something went wrong, please contact the application owner"));
+                    MessageBox.Show("Something went wrong, please contact the application owner");
                     Log.Log.WriteLog("btnSave_OrderSubmit_Click:CommunicationException " + communicationEx,
                         MethodBase.GetCurrentMethod().Name, Text, Application.ProductName, EventLogEntryType.Error);
                 }
@@ -546,7 +545,7 @@ namespace BelneZo
                     {
                         // Any row returned for the account opens the back-order dialog at once, so
                         // the user can move those products into the order.
-                        DataTable checkBackOrder = WebService.BackOrderBind(Cmb_Account.Text.ToString());
+                        DataTable checkBackOrder = WebService.BackOrderBind(Cmb_Account.Text);
                         if (checkBackOrder.Rows.Count > 0)
                         {
                             btnBackorderFun();
@@ -558,7 +557,7 @@ namespace BelneZo
             {
                 if (MyHelperClass.CheckForInternetConnection())
                 {
-                    MessageBox.Show(Convert.ToString("Something went wrong, please contact the application owner"));
+                    MessageBox.Show("Something went wrong, please contact the application owner");
                     Log.Log.WriteLog("cmbAccount_SelectedIndexChanged:CommunicationException: " + communicationEx,
                         MethodBase.GetCurrentMethod().Name, Text, Application.ProductName, EventLogEntryType.Error);
                 }
@@ -998,7 +997,7 @@ namespace BelneZo
                 Cursor.Current = Cursors.WaitCursor;
                 if (TxtPartno.Text.Trim() != "")
                 {
-                    DataTable dtpro = WebService.SearchProduct(Cmb_Account.Text.ToString(), TxtPartno.Text.ToString());
+                    DataTable dtpro = WebService.SearchProduct(Cmb_Account.Text, TxtPartno.Text);
                     GrdSearch.Visible = true;
                     panel4.Visible = true;
                     GrdSearch.DataSource = dtpro;
@@ -1019,7 +1018,7 @@ namespace BelneZo
                     {
                         panel4.Width = 350;
                     }
-                    panel4.Height = GrdSearch.Rows.Count - GrdSearch.Rows.Count + 200;
+                    panel4.Height = 200;
                 }
                 else
                 {
@@ -1033,7 +1032,7 @@ namespace BelneZo
             {
                 if (MyHelperClass.CheckForInternetConnection())
                 {
-                    MessageBox.Show(Convert.ToString("Something went wrong, please contact the application owner"));
+                    MessageBox.Show("Something went wrong, please contact the application owner");
                     Log.Log.WriteLog("txtPartno_TextChanged:CommunicationException: " + communicationEx,
                         MethodBase.GetCurrentMethod().Name, Text, Application.ProductName, EventLogEntryType.Error);
 
@@ -1070,8 +1069,8 @@ namespace BelneZo
                 Cursor.Current = Cursors.WaitCursor;
                 if (txtPartNoSubmit.Text.Trim() != "")
                 {
-                    DataTable dtpro = WebService.SearchProduct(cmb_AccountNoSubmited.Text.ToString(),
-                        txtPartNoSubmit.Text.ToString());
+                    DataTable dtpro = WebService.SearchProduct(cmb_AccountNoSubmited.Text,
+                        txtPartNoSubmit.Text);
                     GrdSearchSubmit.Visible = true;
                     panel7.Visible = true;
                     GrdSearchSubmit.DataSource = dtpro;
@@ -1090,7 +1089,7 @@ namespace BelneZo
                     {
                         panel7.Width = 350;
                     }
-                    panel7.Height = GrdSearchSubmit.Rows.Count - GrdSearchSubmit.Rows.Count + 200;
+                    panel7.Height = 200;
                 }
                 else
                 {
@@ -1103,7 +1102,7 @@ namespace BelneZo
             {
                 if (MyHelperClass.CheckForInternetConnection())
                 {
-                    MessageBox.Show(Convert.ToString("Something went wrong, please contact the application owner"));
+                    MessageBox.Show("Something went wrong, please contact the application owner");
                     Log.Log.WriteLog("txtPartNoSubmit_TextChanged:CommunicationException: " + communicationEx,
                         MethodBase.GetCurrentMethod().Name, Text, Application.ProductName, EventLogEntryType.Error);
 
@@ -1598,16 +1597,15 @@ namespace BelneZo
                 if (GrdMaterialDetail.RowCount > 0)
                 {
                     var status = "Not Transmitted";
-                    DialogResult res = DialogResult.None;
-                    res = MessageBox.Show("Do you want to Save Order?", "Customer Order", MessageBoxButtons.YesNo,
-                        MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2);
+                    DialogResult res = MessageBox.Show("Do you want to Save Order?", "Customer Order",
+                        MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2);
                     if (res == DialogResult.Yes)
                         SaveMailnTab(status, "Saved");
                 }
                 else
                 {
-                    DialogResult res = DialogResult.None;
-                    res = MessageBox.Show("Do you want to close customer order application?", "Customer Order",
+                    DialogResult res = MessageBox.Show("Do you want to close customer order application?",
+                        "Customer Order",
                         MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2);
                     if (res == DialogResult.No)
                         e.Cancel = true;
@@ -1908,7 +1906,7 @@ namespace BelneZo
                 if (Cmb_Account.Text != "Select Account")
                 {
                     Cursor.Current = Cursors.WaitCursor;
-                    DataTable checkBackOrder = WebService.BackOrderBind(Cmb_Account.Text.ToString());
+                    DataTable checkBackOrder = WebService.BackOrderBind(Cmb_Account.Text);
                     if (checkBackOrder.Rows.Count > 0)
                     {
                         btnBackorderFun();
@@ -1919,7 +1917,7 @@ namespace BelneZo
             {
                 if (MyHelperClass.CheckForInternetConnection())
                 {
-                    MessageBox.Show(Convert.ToString("Something went wrong, please contact the application owner"));
+                    MessageBox.Show("Something went wrong, please contact the application owner");
                     Log.Log.WriteLog("FrmCustomerOrders_Shown:CommunicationException " + communicationEx,
                         MethodBase.GetCurrentMethod().Name, Text, Application.ProductName, EventLogEntryType.Error);
                 }
@@ -2055,7 +2053,7 @@ namespace BelneZo
             {
                 if (MyHelperClass.CheckForInternetConnection())
                 {
-                    MessageBox.Show(Convert.ToString("Something went wrong, please contact the application owner"));
+                    MessageBox.Show("Something went wrong, please contact the application owner");
                     Log.Log.WriteLog("LoadAccount:CommunicationException " + communicationEx,
                         MethodBase.GetCurrentMethod().Name, Text, Application.ProductName, EventLogEntryType.Error);
                 }
@@ -2087,7 +2085,7 @@ namespace BelneZo
             {
                 if (MyHelperClass.CheckForInternetConnection())
                 {
-                    MessageBox.Show(Convert.ToString("Something went wrong, please contact the application owner"));
+                    MessageBox.Show("Something went wrong, please contact the application owner");
                     Log.Log.WriteLog("OrderNumber:CommunicationException: " + communicationEx,
                         MethodBase.GetCurrentMethod().Name, Text, Application.ProductName, EventLogEntryType.Error);
                 }
@@ -2224,18 +2222,15 @@ namespace BelneZo
                 {
                     // The question defaults to No (Button2), so pressing Enter does not add the
                     // product to the back-order list.
-                    var addproduct = DialogResult.None;
-                    addproduct = MessageBox.Show(
+                    var addproduct = MessageBox.Show(
                         "Do you want to save this product to back order list?",
                         "Customer Order",
                         MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2);
                     if (addproduct == DialogResult.Yes)
                     {
-                        var CheckBackOrder = new DataTable();
-                        CheckBackOrder = WebService.CheckBackOrder(Cmb_Account.Text.ToString(),
+                        var CheckBackOrder = WebService.CheckBackOrder(Cmb_Account.Text,
                             Convert.ToString(GrdSearch.CurrentRow.Cells["Part_No"].Value));
-                        var Count = new DataTable();
-                        Count = WebService.TotalBackOrder(Cmb_Account.Text.ToString());
+                        var Count = WebService.TotalBackOrder(Cmb_Account.Text);
                         // A product already on the account's back-order list is refused first.
                         // Otherwise the list is capped at 20: with 20 rows already present, a 21st
                         // is refused.
@@ -2253,8 +2248,7 @@ namespace BelneZo
                         }
                         else
                         {
-                            bool isSaved = false;
-                            isSaved = WebService.BackOrderInsurt(Cmb_Account.Text.ToString(),
+                            bool isSaved = WebService.BackOrderInsurt(Cmb_Account.Text,
                                 Convert.ToString(GrdSearch.CurrentRow.Cells["Part_No"].Value),
                                 Convert.ToString(GrdSearch.CurrentRow.Cells["Description"].Value),
                                 Convert.ToString(GrdSearch.CurrentRow.Cells["Availiable"].Value),
@@ -2281,7 +2275,7 @@ namespace BelneZo
             {
                 if (MyHelperClass.CheckForInternetConnection())
                 {
-                    MessageBox.Show(Convert.ToString("Something went wrong, please contact the application owner"));
+                    MessageBox.Show("Something went wrong, please contact the application owner");
                     Log.Log.WriteLog("AddDatainGrid:CommunicationException: " + communicationEx,
                         MethodBase.GetCurrentMethod().Name, Text, Application.ProductName, EventLogEntryType.Error);
                 }
@@ -2316,12 +2310,12 @@ namespace BelneZo
                     return;
                 }
                 // The header must exist before any line is saved; a false result writes no lines.
-                j = WebService.SaveMainTabHeader(Ordernumber, Cmb_Account.Text.ToString(), StatusP);
+                j = WebService.SaveMainTabHeader(Ordernumber, Cmb_Account.Text, StatusP);
                 if (j)
                 {
                     for (int m = 0; m < GrdMaterialDetail.Rows.Count; m++)
                     {
-                        i = WebService.SaveMainTab(Ordernumber, Cmb_Account.Text.ToString(),
+                        i = WebService.SaveMainTab(Ordernumber, Cmb_Account.Text,
                             Convert.ToString(GrdMaterialDetail.Rows[m].Cells["Part_No"].Value),
                             Convert.ToString(GrdMaterialDetail.Rows[m].Cells["Description"].Value),
                             Convert.ToString(GrdMaterialDetail.Rows[m].Cells["Availiable"].Value),
@@ -2331,9 +2325,9 @@ namespace BelneZo
                             Convert.ToString(GrdMaterialDetail.Rows[m].Cells["Vat"].Value),
                             Convert.ToString(GrdMaterialDetail.Rows[m].Cells["VatAmount"].Value),
                             Convert.ToString(GrdMaterialDetail.Rows[m].Cells["TotalAmount"].Value),
-                            TxtTotalNetAmount.Text.ToString(),
-                            TxtTotalVAT.Text.ToString(),
-                            TxtTotalGrossAmount.Text.ToString(),
+                            TxtTotalNetAmount.Text,
+                            TxtTotalVAT.Text,
+                            TxtTotalGrossAmount.Text,
                             StatusP,
                             Convert.ToString(GrdMaterialDetail.Rows[m].Cells["StockLimit"].Value)
                             );
@@ -2345,16 +2339,16 @@ namespace BelneZo
                             MessageBox.Show("Order Not " + Message, "Customer Order");
                             if (m > 0)
                             {
-                                k = WebService.DeleteSubmittedAll(Cmb_Account.Text.ToString(), Ordernumber);
+                                k = WebService.DeleteSubmittedAll(Cmb_Account.Text, Ordernumber);
                                 if (k)
                                 {
-                                    t_DeleteHeader = WebService.DeleteSubmitHeader(Cmb_Account.Text.ToString(),
+                                    t_DeleteHeader = WebService.DeleteSubmitHeader(Cmb_Account.Text,
                                         Ordernumber);
                                 }
                             }
                             else
                             {
-                                t_DeleteHeader = WebService.DeleteSubmitHeader(Cmb_Account.Text.ToString(),
+                                t_DeleteHeader = WebService.DeleteSubmitHeader(Cmb_Account.Text,
                                     Ordernumber);
                             }
                             break;
@@ -2390,7 +2384,7 @@ namespace BelneZo
             {
                 if (MyHelperClass.CheckForInternetConnection())
                 {
-                    MessageBox.Show(Convert.ToString("Something went wrong, please contact the application owner"));
+                    MessageBox.Show("Something went wrong, please contact the application owner");
                     Log.Log.WriteLog("SaveMailnTab:CommunicationException " + communicationEx,
                         MethodBase.GetCurrentMethod().Name, Text, Application.ProductName, EventLogEntryType.Error);
                 }
@@ -2507,7 +2501,7 @@ namespace BelneZo
             {
                 if (MyHelperClass.CheckForInternetConnection())
                 {
-                    MessageBox.Show(Convert.ToString("Something went wrong, please contact the application owner"));
+                    MessageBox.Show("Something went wrong, please contact the application owner");
                     Log.Log.WriteLog("LoadOrder():CommunicationException: " + communicationEx,
                         MethodBase.GetCurrentMethod().Name, Text, Application.ProductName, EventLogEntryType.Error);
                 }
@@ -2538,7 +2532,7 @@ namespace BelneZo
                     // returned table supplies a default those lines are removed locally only.
                     if (Convert.ToString(DgvOrderSubmited.CurrentRow.Cells["DeleteCount"].Value) == "0")
                     {
-                        isdeleted = WebService.DeleteSubmitted(cmb_AccountNoSubmited.Text.ToString(),
+                        isdeleted = WebService.DeleteSubmitted(cmb_AccountNoSubmited.Text,
                             Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value), SelectDelete);
                         if (isdeleted)
                         {
@@ -2561,7 +2555,7 @@ namespace BelneZo
                         Txb_TotalNetAmount_Submitted.Text = "";
                         Txb_TotalVat_Submitted.Text = "";
                         Txb_TotalGrossAmount_Submitted.Text = "";
-                        var deleteheader = WebService.DeleteSubmitHeader(cmb_AccountNoSubmited.Text.ToString(),
+                        var deleteheader = WebService.DeleteSubmitHeader(cmb_AccountNoSubmited.Text,
                             Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value));
                         DgvOrderSubmited.DataSource = null;
                         // Unbound first, so that an account left with no order shows none.
@@ -2580,7 +2574,7 @@ namespace BelneZo
             {
                 if (MyHelperClass.CheckForInternetConnection())
                 {
-                    MessageBox.Show(Convert.ToString("Something went wrong, please contact the application owner"));
+                    MessageBox.Show("Something went wrong, please contact the application owner");
                     Log.Log.WriteLog("dgvOrderSubmited_Delete:CommunicationException: " + communicationEx,
                         MethodBase.GetCurrentMethod().Name, Text, Application.ProductName, EventLogEntryType.Error);
                 }
@@ -2606,11 +2600,11 @@ namespace BelneZo
                 {
                     var deleted = false;
                     var deleteheader = false;
-                    deleted = WebService.DeleteSubmittedAll(cmb_AccountNoSubmited.Text.ToString(),
+                    deleted = WebService.DeleteSubmittedAll(cmb_AccountNoSubmited.Text,
                         Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value));
                     if (deleted)
                     {
-                        deleteheader = WebService.DeleteSubmitHeader(cmb_AccountNoSubmited.Text.ToString(),
+                        deleteheader = WebService.DeleteSubmitHeader(cmb_AccountNoSubmited.Text,
                             Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value));
                     }
                     else
@@ -2646,7 +2640,7 @@ namespace BelneZo
             {
                 if (MyHelperClass.CheckForInternetConnection())
                 {
-                    MessageBox.Show(Convert.ToString("Something went wrong, please contact the application owner"));
+                    MessageBox.Show("Something went wrong, please contact the application owner");
                     Log.Log.WriteLog("DgvOrderNoSubmit_Delete:CommunicationException: " + communicationEx,
                         MethodBase.GetCurrentMethod().Name, Text, Application.ProductName, EventLogEntryType.Error);
                 }
@@ -2749,18 +2743,15 @@ namespace BelneZo
                     }
                     else
                     {
-                        var addproduct = DialogResult.None;
                         // The question defaults to No, and the same duplicate and 20-product
                         // limits as on the first tab apply.
-                        addproduct = MessageBox.Show("Save to back order list?", "Customer Order",
+                        var addproduct = MessageBox.Show("Save to back order list?", "Customer Order",
                             MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2);
                         if (addproduct == DialogResult.Yes)
                         {
-                            var CheckBackOrder = new DataTable();
-                            CheckBackOrder = WebService.CheckBackOrder(cmb_AccountNoSubmited.Text.ToString(),
+                            var CheckBackOrder = WebService.CheckBackOrder(cmb_AccountNoSubmited.Text,
                                 Convert.ToString(GrdSearchSubmit.CurrentRow.Cells["Part_No"].Value));
-                            var Count = new DataTable();
-                            Count = WebService.TotalBackOrder(cmb_AccountNoSubmited.Text.ToString());
+                            var Count = WebService.TotalBackOrder(cmb_AccountNoSubmited.Text);
                             if (CheckBackOrder.Rows.Count > 0)
                             {
                                 MessageBox.Show("Product already exists in back order list", "Customer Order");
@@ -2775,8 +2766,7 @@ namespace BelneZo
                             }
                             else
                             {
-                                bool isSaved = false;
-                                isSaved = WebService.BackOrderInsurt(cmb_AccountNoSubmited.Text.ToString(),
+                                bool isSaved = WebService.BackOrderInsurt(cmb_AccountNoSubmited.Text,
                                     Convert.ToString(GrdSearchSubmit.CurrentRow.Cells["Part_No"].Value),
                                     Convert.ToString(GrdSearchSubmit.CurrentRow.Cells["Description"].Value),
                                     Convert.ToString(GrdSearchSubmit.CurrentRow.Cells["Availiable"].Value),
@@ -2810,7 +2800,7 @@ namespace BelneZo
             {
                 if (MyHelperClass.CheckForInternetConnection())
                 {
-                    MessageBox.Show(Convert.ToString("Something went wrong, please contact the application owner"));
+                    MessageBox.Show("Something went wrong, please contact the application owner");
                     Log.Log.WriteLog("AddDatainGridSubmit:CommunicationException: " + communicationEx,
                         MethodBase.GetCurrentMethod().Name, Text, Application.ProductName, EventLogEntryType.Error);
                 }
@@ -2837,7 +2827,7 @@ namespace BelneZo
             try
             {
                 DataTable dtordersubmit = WebService.DgvOrderNoSubmitCellDoubleClick(
-                    cmb_AccountNoSubmited.Text.ToString(), RequestNo,
+                    cmb_AccountNoSubmited.Text, RequestNo,
                     Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_DATE"].Value));
                 if (dtordersubmit.Rows.Count > 0)
                 {
@@ -2959,7 +2949,7 @@ namespace BelneZo
             {
                 if (MyHelperClass.CheckForInternetConnection())
                 {
-                    MessageBox.Show(Convert.ToString("Something went wrong, please contact the application owner"));
+                    MessageBox.Show("Something went wrong, please contact the application owner");
                     Log.Log.WriteLog("LoadSOPGridSubmite:CommunicationException " + communicationEx,
                         MethodBase.GetCurrentMethod().Name, Text, Application.ProductName, EventLogEntryType.Error);
                 }
@@ -3037,7 +3027,7 @@ namespace BelneZo
             {
                 Cursor.Current = Cursors.WaitCursor;
 
-                var backOrder = new frmBackOrder(Cmb_Account.Text.ToString());
+                var backOrder = new frmBackOrder(Cmb_Account.Text);
                 // When the dialog closes, this form is enabled again.
                 backOrder.Closed += (s,
                     args) => { Enabled = true; };

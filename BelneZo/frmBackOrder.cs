@@ -187,7 +187,7 @@ namespace BelneZo
                                     // The product is removed from the back order right after its
                                     // row is added. If removal fails, the row still stays in dt
                                     // and the loop carries on.
-                                    deleteSet = WebService.DeleteBackOrder(txb_AccountNoBack.Text.ToString(), Convert.ToString(dgvBackOrder.Rows[i].Cells["CATALOG_NO"].Value));
+                                    deleteSet = WebService.DeleteBackOrder(txb_AccountNoBack.Text, Convert.ToString(dgvBackOrder.Rows[i].Cells["CATALOG_NO"].Value));
 
                                     if (!deleteSet)
                                     {
@@ -404,7 +404,7 @@ namespace BelneZo
             try
             {
                 Cursor.Current = Cursors.WaitCursor;
-                DataTable dt = WebService.BackOrderBind(txb_AccountNoBack.Text.ToString());
+                DataTable dt = WebService.BackOrderBind(txb_AccountNoBack.Text);
                 dgvBackOrder.DataSource = dt;
                 // These column names must exist in the service's table. A missing one throws, and
                 // the exception is logged, which skips the rest of the setup.
@@ -476,7 +476,7 @@ namespace BelneZo
                 {
                     if (Convert.ToBoolean(dgvBackOrder.Rows[i].Cells[0].Value))
                     {
-                        backorderDel = WebService.DeleteBackOrder(txb_AccountNoBack.Text.ToString(), Convert.ToString(dgvBackOrder.Rows[i].Cells["CATALOG_NO"].Value));
+                        backorderDel = WebService.DeleteBackOrder(txb_AccountNoBack.Text, Convert.ToString(dgvBackOrder.Rows[i].Cells["CATALOG_NO"].Value));
                         if (!backorderDel)
                         {
                             MessageBox.Show("delete failed.", "Delete");
@@ -520,12 +520,11 @@ namespace BelneZo
             try
             {
                 Cursor.Current = Cursors.WaitCursor;
-                DataTable dt1 = null;
                 for (int i = 0; i < dgvBackOrder.RowCount; i++)
                 {
                     // A row whose search finds nothing keeps its bound values; the rows after it
                     // are still refreshed.
-                    dt1 = WebService.SearchProduct(txb_AccountNoBack.Text.ToString(), dgvBackOrder.Rows[i].Cells["CATALOG_DESC"].Value.ToString());
+                    DataTable dt1 = WebService.SearchProduct(txb_AccountNoBack.Text, dgvBackOrder.Rows[i].Cells["CATALOG_DESC"].Value.ToString());
                     if (dt1.Rows.Count == 0)
                         continue;
                     dgvBackOrder.Rows[i].Cells["Available"].Value = dt1.Rows[0]["Availiable"];
