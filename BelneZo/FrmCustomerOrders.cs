@@ -298,16 +298,15 @@ namespace BelneZo
                         // The loop stops at the first line that fails, so after it isSaved is
                         // true only when every "Not Transmitted" line was sent.
                         var isSaved = false;
-                        bool up = false;
                         const string TransmittedStatus = "Transmitted";
                         // The header status is changed first. If UpSubmitStatus returns false, no
                         // line is sent and "Order Transmit Failed." is shown. A failed line sets
                         // it back to "Not Transmitted", so the order can be transmitted again.
-                        up = WebService.UpSubmitStatus(
+                        bool statusUpdated = WebService.UpSubmitStatus(
                             Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value),
                             cmb_AccountNoSubmited.Text,
                             Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["ID"].Value), TransmittedStatus);
-                        if (up)
+                        if (statusUpdated)
                         {
                             // Only lines whose STATUS is still "Not Transmitted" are re-sent;
                             // lines with any other status are skipped.
@@ -350,9 +349,8 @@ namespace BelneZo
                             {
                                 // OrderStoredPro is called once for the request, after its lines
                                 // have been written with the new status.
-                                bool o =
-                                    WebService.OrderStoredPro(
-                                        Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value));
+                                WebService.OrderStoredPro(
+                                    Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value));
                                 // The request number is captured before LoadOrder rebinds the
                                 // history grid, because after the rebind CurrentRow refers to a
                                 // row of the new binding.
@@ -1934,8 +1932,8 @@ namespace BelneZo
         }
 
         /// <summary>
-        /// The designer wires this handler to CellMouseClick, so a single click on a popup row adds
-        /// that product.
+        /// As in GrdSearch_CellMouseDoubleClick, the first click has already made the clicked row
+        /// current, so AddDatainGridSubmit adds that row.
         /// </summary>
         private void GrdSearchSubmit_CellMouseDoubleClick(object sender, DataGridViewCellMouseEventArgs e)
         {
@@ -2298,10 +2296,7 @@ namespace BelneZo
             {
                 Cursor.Current = Cursors.WaitCursor;
 
-                bool i = false;
-                bool j = false;
-                bool k = false;
-                bool t_DeleteHeader = false;
+                bool lineSaved = false;
                 string Ordernumber = OrderNumber();
                 // Without a request number nothing is written and "Order Not <Message>" is shown.
                 if (string.IsNullOrEmpty(Ordernumber))
@@ -2310,12 +2305,12 @@ namespace BelneZo
                     return;
                 }
                 // The header must exist before any line is saved; a false result writes no lines.
-                j = WebService.SaveMainTabHeader(Ordernumber, Cmb_Account.Text, StatusP);
-                if (j)
+                bool headerSaved = WebService.SaveMainTabHeader(Ordernumber, Cmb_Account.Text, StatusP);
+                if (headerSaved)
                 {
                     for (int m = 0; m < GrdMaterialDetail.Rows.Count; m++)
                     {
-                        i = WebService.SaveMainTab(Ordernumber, Cmb_Account.Text,
+                        lineSaved = WebService.SaveMainTab(Ordernumber, Cmb_Account.Text,
                             Convert.ToString(GrdMaterialDetail.Rows[m].Cells["Part_No"].Value),
                             Convert.ToString(GrdMaterialDetail.Rows[m].Cells["Description"].Value),
                             Convert.ToString(GrdMaterialDetail.Rows[m].Cells["Availiable"].Value),
@@ -2334,35 +2329,33 @@ namespace BelneZo
                         // When a line fails after earlier ones succeeded (m > 0), the saved lines
                         // are deleted and then the header. When the first line fails, only the
                         // header is deleted. No later line is sent.
-                        if (!i)
+                        if (!lineSaved)
                         {
                             MessageBox.Show("Order Not " + Message, "Customer Order");
                             if (m > 0)
                             {
-                                k = WebService.DeleteSubmittedAll(Cmb_Account.Text, Ordernumber);
-                                if (k)
+                                bool linesDeleted = WebService.DeleteSubmittedAll(Cmb_Account.Text, Ordernumber);
+                                if (linesDeleted)
                                 {
-                                    t_DeleteHeader = WebService.DeleteSubmitHeader(Cmb_Account.Text,
-                                        Ordernumber);
+                                    WebService.DeleteSubmitHeader(Cmb_Account.Text, Ordernumber);
                                 }
                             }
                             else
                             {
-                                t_DeleteHeader = WebService.DeleteSubmitHeader(Cmb_Account.Text,
-                                    Ordernumber);
+                                WebService.DeleteSubmitHeader(Cmb_Account.Text, Ordernumber);
                             }
                             break;
                         }
                     }
-                    // The loop stops at a failure, so i is true only when every line was saved.
-                    // Only then come the success message and the reset of the first tab.
-                    if (i)
+                    // The loop stops at a failure, so lineSaved is true only when every line was
+                    // saved. Only then come the success message and the reset of the first tab.
+                    if (lineSaved)
                     {
                         // Only a transmit runs OrderStoredPro. For request number 1234 the user
                         // then sees "Your request number is 1234 for transmitted order."
                         if (Message == "Transmitted")
                         {
-                            bool o = WebService.OrderStoredPro(Ordernumber);
+                            WebService.OrderStoredPro(Ordernumber);
                         }
 
                         MessageBox.Show(
@@ -2526,13 +2519,12 @@ namespace BelneZo
                     MessageBoxButtons.YesNo);
                 if (result == DialogResult.Yes)
                 {
-                    var isdeleted = false;
                     // Lines added by AddDatainGridSubmit do not set DeleteCount, and
                     // Convert.ToString turns the unset value into an empty string, so unless the
                     // returned table supplies a default those lines are removed locally only.
                     if (Convert.ToString(DgvOrderSubmited.CurrentRow.Cells["DeleteCount"].Value) == "0")
                     {
-                        isdeleted = WebService.DeleteSubmitted(cmb_AccountNoSubmited.Text,
+                        var isdeleted = WebService.DeleteSubmitted(cmb_AccountNoSubmited.Text,
                             Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value), SelectDelete);
                         if (isdeleted)
                         {
@@ -2555,7 +2547,7 @@ namespace BelneZo
                         Txb_TotalNetAmount_Submitted.Text = "";
                         Txb_TotalVat_Submitted.Text = "";
                         Txb_TotalGrossAmount_Submitted.Text = "";
-                        var deleteheader = WebService.DeleteSubmitHeader(cmb_AccountNoSubmited.Text,
+                        WebService.DeleteSubmitHeader(cmb_AccountNoSubmited.Text,
                             Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value));
                         DgvOrderSubmited.DataSource = null;
                         // Unbound first, so that an account left with no order shows none.
@@ -2598,9 +2590,8 @@ namespace BelneZo
                     MessageBoxButtons.YesNo);
                 if (result == DialogResult.Yes)
                 {
-                    var deleted = false;
                     var deleteheader = false;
-                    deleted = WebService.DeleteSubmittedAll(cmb_AccountNoSubmited.Text,
+                    var deleted = WebService.DeleteSubmittedAll(cmb_AccountNoSubmited.Text,
                         Convert.ToString(DgvOrderNoSubmit.CurrentRow.Cells["REQUEST_NO"].Value));
                     if (deleted)
                     {
@@ -2973,15 +2964,12 @@ namespace BelneZo
             try
             {
                 DataTable dtmaterial = (DataTable) GrdMaterialDetail.DataSource;
-                double Gtotal = 0;
-                double.TryParse(Convert.ToString(dtmaterial.Compute("sum(NetAmount)", "")), out Gtotal);
-                TxtTotalNetAmount.Text = $"{Gtotal:0.00}";
-                double Gvtotal = 0;
-                double.TryParse(Convert.ToString(dtmaterial.Compute("sum(VatAmount)", "")), out Gvtotal);
-                TxtTotalVAT.Text = $"{Gvtotal:0.00}";
-                double GAmounttotal = 0;
-                double.TryParse(Convert.ToString(dtmaterial.Compute("sum(TotalAmount)", "")), out GAmounttotal);
-                TxtTotalGrossAmount.Text = $"{GAmounttotal:0.00}";
+                double.TryParse(Convert.ToString(dtmaterial.Compute("sum(NetAmount)", "")), out double netTotal);
+                TxtTotalNetAmount.Text = $"{netTotal:0.00}";
+                double.TryParse(Convert.ToString(dtmaterial.Compute("sum(VatAmount)", "")), out double vatTotal);
+                TxtTotalVAT.Text = $"{vatTotal:0.00}";
+                double.TryParse(Convert.ToString(dtmaterial.Compute("sum(TotalAmount)", "")), out double grossTotal);
+                TxtTotalGrossAmount.Text = $"{grossTotal:0.00}";
             }
             catch (Exception ex)
             {
@@ -2999,15 +2987,12 @@ namespace BelneZo
             try
             {
                 DataTable dtmaterial = (DataTable) DgvOrderSubmited.DataSource;
-                double Gtotal = 0;
-                double.TryParse(Convert.ToString(dtmaterial.Compute("sum(NET_AMOUNT)", "")), out Gtotal);
-                Txb_TotalNetAmount_Submitted.Text = $"{Gtotal:0.00}";
-                double Gvtotal = 0;
-                double.TryParse(Convert.ToString(dtmaterial.Compute("sum(VAT_AMOUNT)", "")), out Gvtotal);
-                Txb_TotalVat_Submitted.Text = $"{Gvtotal:0.00}";
-                double GAmounttotal = 0;
-                double.TryParse(Convert.ToString(dtmaterial.Compute("sum(TOTAL_AMOUNT)", "")), out GAmounttotal);
-                Txb_TotalGrossAmount_Submitted.Text = $"{GAmounttotal:0.00}";
+                double.TryParse(Convert.ToString(dtmaterial.Compute("sum(NET_AMOUNT)", "")), out double netTotal);
+                Txb_TotalNetAmount_Submitted.Text = $"{netTotal:0.00}";
+                double.TryParse(Convert.ToString(dtmaterial.Compute("sum(VAT_AMOUNT)", "")), out double vatTotal);
+                Txb_TotalVat_Submitted.Text = $"{vatTotal:0.00}";
+                double.TryParse(Convert.ToString(dtmaterial.Compute("sum(TOTAL_AMOUNT)", "")), out double grossTotal);
+                Txb_TotalGrossAmount_Submitted.Text = $"{grossTotal:0.00}";
             }
             catch (Exception ex)
             {
